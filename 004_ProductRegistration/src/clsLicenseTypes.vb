@@ -17,5 +17,6 @@ Public Enum LicenseType
     <System.ComponentModel.Description("An enterprise license for all systems owned by the company")> Enterprise = 44
     <System.ComponentModel.Description("License per-user instead of per-machine")> Individual = 55
     <System.ComponentModel.Description("Default when there is no license")> None = 86
+    <System.ComponentModel.Description("A full license")> Full = 11
 
 End Enum

@@ -63,6 +63,7 @@ Public Class frmRegistration
                     radTrial.Checked = True
                     radTrial.Enabled = True
                     lblDaysLeft.Visible = True
+                    lblDaysLeft.Text = licenseData.DaysLeft & " days left"
                 End If
             Case LicenseType.Full, LicenseType.Trial
                 radTrial.Checked = True

@@ -36,5 +36,14 @@ namespace Belreria.RemoteInstall.Properties {
                 this["ShowStartupScreen"] = value;
             }
         }
+
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://localhost:8242/licensing/productactivation.asmx")]
+        public string ActivationServiceURL {
+            get {
+                return ((string)(this["ActivationServiceURL"]));
+            }
+        }
     }
 }

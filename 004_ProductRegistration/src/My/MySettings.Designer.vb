@@ -54,4 +54,13 @@ Namespace My
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.ProductRegistration.My.MySettings
+            Get
+                Return Global.ProductRegistration.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
