@@ -127,7 +127,7 @@ Public Class LicensingTests
                End Using
            End Sub)
         For i As Integer = 1 To 50
-            If File.Exists(log) Then Exit For
+            If File.Exists(log) AndAlso File.ReadAllText(log).EndsWith(vbLf) Then Exit For
             Thread.Sleep(100)
         Next
         Assert.Equal("http://www.belreria.example/purchase", File.ReadAllText(log).Trim())
