@@ -5,7 +5,6 @@ namespace Belreria.RemoteInstall.Core
     using System.Linq;
     using System.Management;
     using System.ComponentModel;
-    using Belreria.RemoteInstall.Core.Events;
 
     /// <summary>
     /// Base for all actions; derived classes override Execute and the display properties, and share

@@ -183,10 +183,10 @@ namespace Belreria.RemoteInstall.Core
 
         private void ProjectRunner_JobReportedProgress(object sender, ProgressReportEventArgs e)
         {
-            // Counts are recomputed only when the reporting job has left NotStarted and
+            // Counts are recomputed only when the reporting job has left Queued and
             // InProgress.
             if (e.ProgressReport.Job.Status != ProjectJob.StatusType.InProgress &&
-                e.ProgressReport.Job.Status != ProjectJob.StatusType.NotStarted)
+                e.ProgressReport.Job.Status != ProjectJob.StatusType.Queued)
             {
                 ProjectProgressEventArgs newEvent = new ProjectProgressEventArgs();
                 Int32 FailureCount = (from x in this.ProjectRunner.Jobs

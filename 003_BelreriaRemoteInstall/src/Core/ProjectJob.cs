@@ -99,14 +99,24 @@ namespace Belreria.RemoteInstall.Core
                 
                 // The action runs on its own task so the wait below can be bounded by the timeout
                 // and interrupted through ct.
-                var task = Task<ActionResult>.Factory.StartNew(() => oa.Action.Execute(Computer, Credentials, this));
+                // An exception from the action (a target that cannot be reached, for one) fails
+                // this job only.
+                var task = Task<ActionResult>.Factory.StartNew(() =>
+                {
+                    try { return oa.Action.Execute(Computer, Credentials, this); }
+                    catch (Exception ex) { return new ActionResult { Result = ActionStatusType.Failed, Message = ex.Message }; }
+                });
                 
 
                 try {
 
                     // The timeout is in milliseconds. -1 waits without limit when the timeout
-                    // option is unchecked.
-                    task.Wait(Timeout.IsChecked ? Timeout.Timeout : -1, ct);
+                    // option is unchecked. An action that runs past it is stopped and fails.
+                    if (!task.Wait(Timeout.IsChecked ? Timeout.Timeout : -1, ct))
+                    {
+                        oa.Action.Cancel();
+                        task = Task.FromResult(new ActionResult { Result = ActionStatusType.Failed, Message = "Timed out after " + Timeout.Timeout + " ms" });
+                    }
 
                 }
                 catch (OperationCanceledException)
@@ -157,7 +167,7 @@ namespace Belreria.RemoteInstall.Core
 
                 this.ProjectRunner.ReportProgress(new ProgressReport() { ReportType = ProgressReport.ProgressReportType.JobValue, Job = this, Message = "Job Completed Action: " + oa.Action.Name, Status = ActionStatusType.Success, Value = "" });
 
-                AddToLog("Ending action " + oa.Action.Name + " with result " + result.Result.ToString());
+                AddToLog("Ending action " + oa.Action.Name + " with result " + task.Result.Result.ToString());
 
             }
             

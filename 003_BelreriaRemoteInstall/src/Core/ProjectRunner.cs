@@ -9,7 +9,6 @@ using System.Threading;
 using System.Windows.Forms;
 using Microsoft.Win32;
 using Belreria.RemoteInstall.Core;
-using Belreria.RemoteInstall.Core.Events;
 
 namespace Belreria.RemoteInstall.Core
 {

@@ -129,9 +129,11 @@ namespace Belreria.RemoteInstall.Core.Actions
 
             
 
-            // Success or failure is reported through progress events only; the returned result is
-            // left as created.
-            DeleteFilesWithWMI(scope, job);
+            if (!DeleteFilesWithWMI(scope, job))
+            {
+                result.Result = ActionStatusType.Failed;
+                result.Message = "Deleting of the file(s) " + FileName + " was not successful.";
+            }
 
             if (shareMapped)
             {

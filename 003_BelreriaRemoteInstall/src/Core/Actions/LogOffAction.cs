@@ -4,7 +4,7 @@ using System.Xml.Serialization;
 namespace Belreria.RemoteInstall.Core.Actions
 {
 	/// <summary>
-	/// Force picks ShutdownFlagType.Forced for PerformShutdown, otherwise Normal.
+	/// Force picks ShutdownFlagType.ForcedLogOff for PerformShutdown, otherwise LogOff.
 	/// </summary>
 	[Serializable()]
 	public class LogOffAction : ShutdownBase
@@ -50,7 +50,7 @@ namespace Belreria.RemoteInstall.Core.Actions
 				JobActionProgress = "..."
 			}));
 
-			ShutdownBase.ShutdownResult shutdownResult = this.PerformShutdown(this.Force ? ShutdownFlagType.Forced : ShutdownFlagType.Normal, computer, credentials);
+			ShutdownBase.ShutdownResult shutdownResult = this.PerformShutdown(this.Force ? ShutdownFlagType.ForcedLogOff : ShutdownFlagType.LogOff, computer, credentials);
 
 			// Only ReturnCode zero counts as success. The shutdown message goes unchanged to both
 			// the report and the result.

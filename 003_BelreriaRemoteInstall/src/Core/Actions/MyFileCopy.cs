@@ -5,8 +5,6 @@ using System.Linq;
 using System.Management;
 using System.Threading;
 using System.Threading.Tasks;
-using Belreria.RemoteInstall.Core.Extensions;
-using Belreria.RemoteInstall.Resources;
 
 namespace Belreria.RemoteInstall.Core.Actions {
     [Serializable()]
@@ -510,9 +508,9 @@ namespace Belreria.RemoteInstall.Core.Actions {
                 foreach (string x in foundFiles) {
                     //Get the file partial path from the source
                     file = x.Replace(_Source, "");
-                    //If that path start with a \ remove it
+                    //If that path start with a \ (or the / that Mono's GetFiles gives) remove it
 
-                    if (file.StartsWith("\\")) {
+                    if (file.StartsWith("\\") || file.StartsWith("/")) {
                         file = file.Substring(1);
                     }
                     Files.Add(file);
@@ -562,7 +560,8 @@ namespace Belreria.RemoteInstall.Core.Actions {
 
                 // Each file's own subfolder is created before copying, since with AllDirectories
                 // the matches can sit in nested folders.
-                string outDir = Path.GetDirectoryName(Path.Combine(_Destination, f));
+                // The full path first: under Mono, GetDirectoryName of a UNC path mixes separators.
+                string outDir = Path.GetDirectoryName(Path.GetFullPath(Path.Combine(_Destination, f)));
                 if (!Directory.Exists(outDir)) {
                     try {
                         // Create directory and if needed its parent directories

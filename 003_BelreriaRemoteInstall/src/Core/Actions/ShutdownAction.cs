@@ -33,7 +33,7 @@ namespace Belreria.RemoteInstall.Core.Actions
         }
 
         /// <summary>
-        /// When true, the request uses ForcedShutdown rather than Shutdown.
+        /// When true, the request uses ForcedShutdown rather than ShutDown.
         /// </summary>
         public bool Force { get; set; }
 
@@ -44,7 +44,7 @@ namespace Belreria.RemoteInstall.Core.Actions
             // pending. Value stays 0 in every report from this action.
             OnReportProgress(new ProgressReportEventArgs(new ProgressReport() { Job = job, Action = this, Message = "Sending Shutdown Request", ReportType = ProgressReport.ProgressReportType.ActionValue, Status = ActionStatusType.InProgress, Value = 0, JobActionProgress = "..." }));
 
-            ShutdownResult shutResult = PerformShutdown(Force ? ShutdownFlagType.ForcedShutdown : ShutdownFlagType.Shutdown, computer, credentials);
+            ShutdownResult shutResult = PerformShutdown(Force ? ShutdownFlagType.ForcedShutdown : ShutdownFlagType.ShutDown, computer, credentials);
 
             // A return code of 0 is the only success. Any other code is reported as Failed with
             // the message that came back.

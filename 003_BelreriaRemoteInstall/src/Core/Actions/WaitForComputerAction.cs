@@ -152,7 +152,7 @@ namespace Belreria.RemoteInstall.Core.Actions
                      Job = job,
                      ReportType = ProgressReport.ProgressReportType.ActionValue,
                      Action = this,
-                     Message = "Wait Complete: Success",
+                     Message = "Wait Complete: " + result.Message,
                      Status = ActionStatusType.Failed,
                      Value = 0,
                      Value2 = 0,
