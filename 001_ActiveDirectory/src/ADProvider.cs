@@ -558,7 +558,7 @@ namespace ActiveDirectory
                 // Load a few required properties
                 if (propertiesToLoad != null)
                 {
-                    foreach (string property in propertiesToLoad)
+                    foreach (string property in new string[] { "name", "objectCategory", "groupType", "Description", "objectGUID", "userAccountControl", "operatingSystem", "isCriticalSystemObject" })
                     {
                         searcher.PropertiesToLoad.Add(property);
                     }
@@ -681,10 +681,10 @@ namespace ActiveDirectory
                                 searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)(objectClass=builtinDomain))";
                                 break;
                             default:
-                                // For other categories this builds two filters joined side by
-                                // side, with no outer operator around them.
-                                searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container))" +
-                                                  "(&(objectClass=" + objectCategory.ToString() + "))";
+                                // For other categories: the containers, to browse through, or
+                                // objects of that category.
+                                searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)" +
+                                                  "(objectClass=" + objectCategory.ToString() + "))";
                                 break;
                         }
                     }
@@ -930,19 +930,19 @@ namespace ActiveDirectory
                     case ADObjectCategory.Computer:
                         // Computers without an operatingSystem value also match the negated test,
                         // so they are counted as workstations.
-                        searcher.Filter = "(&(objectClass=computer)(!operatingSystem=*Server*))";
+                        searcher.Filter = "(&(objectClass=computer)(!(operatingSystem=*Server*)))";
                         break;
                     case ADObjectCategory.Server:
                         searcher.Filter = "(&(objectClass=computer)(operatingSystem=*Server*))";
                         break;
                     case ADObjectCategory.Group:
-                        searcher.Filter = "((objectClass=Group))";
+                        searcher.Filter = "(objectClass=Group)";
                         break;
                     case ADObjectCategory.PrintQueue:
-                        searcher.Filter = "((objectClass=PrintQueue))";
+                        searcher.Filter = "(objectClass=PrintQueue)";
                         break;
                     case ADObjectCategory.User:
-                        searcher.Filter = "(&(objectClass=user)(!objectClass=computer))";
+                        searcher.Filter = "(&(objectClass=user)(!(objectClass=computer)))";
                         break;
                     default:
                         // An empty filter makes DirectorySearcher fall back to its default, which
@@ -1540,7 +1540,9 @@ namespace ActiveDirectory
                     strFilter.AppendFormat("(objectSid={0})", BuildOctetString(resultBytes));
                 }
             }
-            // If the user has no token groups the filter is "(|)", an empty OR.
+            // A user with no token groups is a member of none ("(|)" is no filter).
+            if (strFilter.Length == 2)
+                return searchResultCollection;
             strFilter.Append(")");
 
             DirectorySearcher searcher = new DirectorySearcher(GetDirectoryEntryFromPath(ADProvider.GetRootDSE()), strFilter.ToString());

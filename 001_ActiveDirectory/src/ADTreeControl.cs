@@ -518,10 +518,10 @@ namespace ActiveDirectory
                         indexToReturn = 32;
                         break;
                     case ADObjectCategory.Site:
-                        indexToReturn = 34;
+                        indexToReturn = 35;
                         break;
                     case ADObjectCategory.Sites:
-                        indexToReturn = 35;
+                        indexToReturn = 34;
                         break;
                     case ADObjectCategory.Subnet:
                         indexToReturn = 36;

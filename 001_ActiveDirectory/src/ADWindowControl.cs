@@ -930,10 +930,10 @@ namespace ActiveDirectory
                         img = 32; // "ServerDCWait16.png";
                         break;
                     case ADObjectCategory.Site:
-                        img = 34; // "SitesWait16.png";
+                        img = 35; // "SiteWait16.png";
                         break;
                     case ADObjectCategory.Sites:
-                        img = 35; // "SiteWait16.png";
+                        img = 34; // "SitesWait16.png";
                         break;
                     case ADObjectCategory.Subnet:
                         img = 36; // "SubnetWait16.png";

@@ -1,0 +1,46 @@
+using System;
+using System.Windows.Forms;
+
+namespace ActiveDirectory
+{
+    /// <summary>
+    /// Picks a container of the domain (OUs and containers only) and whether its sub-containers
+    /// count too.
+    /// </summary>
+    public partial class OUSelector : Form
+    {
+        /// <summary>
+        /// The code does not say what the argument means; it is read here as the plainest thing
+        /// it can be: the starting state of the "include sub-containers" check box.
+        /// </summary>
+        public OUSelector(bool includeSubItems)
+        {
+            InitializeComponent();
+            chkIncludeSubItems.Checked = includeSubItems;
+            adTreeControl1.LimitResultsToObjectCategory = ADObjectCategory.Container;
+        }
+
+        /// <summary>
+        /// The LDAP path of the selected container, or "" when none is selected.
+        /// </summary>
+        public string SelectedPath
+        {
+            get { return adTreeControl1.SelectedPath; }
+        }
+
+        public bool IncludeSubItems
+        {
+            get { return chkIncludeSubItems.Checked; }
+        }
+
+        private void OUSelector_Load(object sender, EventArgs e)
+        {
+            adTreeControl1.EnumerateObjectsForDomain();
+        }
+
+        private void adTreeControl1_SelectedPathChanged(object sender, Events.SelectedPathChangedEventArgs e)
+        {
+            btnOK.Enabled = !string.IsNullOrEmpty(e.Path);
+        }
+    }
+}
