@@ -1,0 +1,94 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using ActiveDirectory;
+using ActiveDirectory.Events;
+using Xunit;
+using static ActiveDirectoryTests.Ui;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace ActiveDirectoryTests
+{
+    /// <summary>
+    /// The tree and the window on the test's own directory (test.ldif).
+    /// </summary>
+    public class ControlTests
+    {
+        internal static TreeView Tree(ADTreeControl control)
+        {
+            return Field<TreeView>(control, "treeView1");
+        }
+
+        internal static ADTreeControl LoadedTree()
+        {
+            ADTreeControl tree = Hosted<ADTreeControl>();
+            Run(() => tree.EnumerateObjectsForDomain("test.local"));
+            return tree;
+        }
+
+        internal static TreeNode Node(TreeNode parent, string text)
+        {
+            return parent.Nodes.Cast<TreeNode>().Single(n => n.Text == text);
+        }
+
+        internal static Dictionary<string, ListViewItem> ItemsOf(ADWindowControl window)
+        {
+            return Get(() => Field<ListView>(window, "lvADItems").Items.Cast<ListViewItem>().ToDictionary(i => i.Text));
+        }
+
+        internal static void WaitForLoad(ADWindowControl window)
+        {
+            WaitFor(() => Field<ToolStripStatusLabel>(window, "lblItemCount").Text.EndsWith("items found"));
+        }
+
+        internal static ADWindowControl Showing(string path)
+        {
+            ADWindowControl window = Hosted<ADWindowControl>();
+            Run(() => window.BeginDisplayContent(path));
+            WaitForLoad(window);
+            return window;
+        }
+
+        [Fact]
+        public void TreeLoadsTheDomainAndSelectingAContainerLoadsItAndRaisesItsPath()
+        {
+            ADTreeControl tree = LoadedTree();
+            TreeNode root = Get(() => Tree(tree).Nodes[0]);
+            Assert.Equal(new[] { "Branch", "Users" }, Get(() => root.Nodes.Cast<TreeNode>().Select(n => n.Text).OrderBy(t => t).ToArray()));
+
+            List<SelectedPathChangedEventArgs> raised = new List<SelectedPathChangedEventArgs>();
+            tree.SelectedPathChanged += (s, e) => raised.Add(e);
+            TreeNode branch = Get(() => Node(root, "Branch"));
+            Run(() => Tree(tree).SelectedNode = branch);
+            WaitFor(() => branch.Nodes.Count == 7 && branch.IsExpanded);
+
+            Assert.Equal(Branch, raised.Single().Path);
+            Assert.Same(branch, raised.Single().Node);
+            Assert.Equal(Branch, Get(() => tree.SelectedPath));
+            // Each kind gets its own icon: a disabled user 20, a server 13, a computer 3.
+            Assert.Equal(20, Get(() => Node(branch, "Ben").ImageIndex));
+            Assert.Equal(13, Get(() => Node(branch, "SRV1").ImageIndex));
+            Assert.Equal(3, Get(() => Node(branch, "PC1").ImageIndex));
+        }
+
+        [Fact]
+        public void WindowListsAContainersObjectsWithTheirKindAndTheQuickFilterNarrowsIt()
+        {
+            ADWindowControl window = Showing(Branch);
+            Dictionary<string, ListViewItem> items = ItemsOf(window);
+            Assert.Equal(7, items.Count);
+            Assert.Equal("Person Disabled", items["Ben"].SubItems[1].Text);
+            Assert.Equal(20, items["Ben"].ImageIndex);
+            Assert.Equal("Server", items["SRV1"].SubItems[1].Text);
+            Assert.Equal(13, items["SRV1"].ImageIndex);
+            Assert.Equal("Global Security Group", items["Staff"].SubItems[1].Text);
+            Assert.Equal("Organizational Unit", items["Sub"].SubItems[1].Text);
+
+            Run(() => Field<ToolStripTextBox>(window, "txtSearch").Text = "pc");
+            WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 1);
+            Assert.Equal("PC1", ItemsOf(window).Keys.Single());
+        }
+    }
+}
