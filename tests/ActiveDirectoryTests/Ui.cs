@@ -50,6 +50,14 @@ namespace ActiveDirectoryTests
             Host.Invoke(action);
         }
 
+        /// <summary>
+        /// Runs the action on the UI thread without waiting, for one that opens a modal dialog.
+        /// </summary>
+        public static void Post(Action action)
+        {
+            Host.BeginInvoke(action);
+        }
+
         public static T Get<T>(Func<T> read)
         {
             return (T)Host.Invoke(read);
