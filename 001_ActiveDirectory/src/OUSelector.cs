@@ -21,12 +21,10 @@ namespace ActiveDirectory
         }
 
         /// <summary>
-        /// The LDAP path of the selected container, or "" when none is selected.
+        /// The LDAP path of the selected container, or "" when none is selected. It is kept as it
+        /// is chosen: the tree may drop its selection when the dialog closes (seen under Mono).
         /// </summary>
-        public string SelectedPath
-        {
-            get { return adTreeControl1.SelectedPath; }
-        }
+        public string SelectedPath { get; private set; } = "";
 
         public bool IncludeSubItems
         {
@@ -40,6 +38,7 @@ namespace ActiveDirectory
 
         private void adTreeControl1_SelectedPathChanged(object sender, Events.SelectedPathChangedEventArgs e)
         {
+            SelectedPath = e.Path;
             btnOK.Enabled = !string.IsNullOrEmpty(e.Path);
         }
     }

@@ -41,7 +41,7 @@ namespace CommonUtils
             this.ofdTxt = new System.Windows.Forms.OpenFileDialog();
             this.btnSortAsc = new System.Windows.Forms.Button();
             this.btnSortDesc = new System.Windows.Forms.Button();
-            this.spinner1 = new CommonUtils.Spinner();
+            this.spinner1 = new RegistrationLicensing.AeroWaitSpinner();
             ((System.ComponentModel.ISupportInitialize)(this.grdTargetSystems)).BeginInit();
             this.panel1.SuspendLayout();
             this.SuspendLayout();
@@ -268,6 +268,6 @@ namespace CommonUtils
         private System.Windows.Forms.Button btnSortAsc;
         private System.Windows.Forms.Button btnSortDesc;
         private System.Windows.Forms.DataGridViewTextBoxColumn NameOrIP;
-        private Spinner spinner1;
+        private RegistrationLicensing.AeroWaitSpinner spinner1;
     }
 }

@@ -8,6 +8,7 @@ using System.Linq;
 using System.Threading;
 using System.Threading.Tasks;
 using System.Windows.Forms;
+using ActiveDirectory;
 
 namespace CommonUtils
 {
@@ -127,8 +128,9 @@ namespace CommonUtils
         /// </summary>
         private void CountRows()
         {
-            // Bulk inserts suppress counting here and call CountRows once when they finish.
-            if (IsAddingRows)
+            // Bulk inserts suppress counting here and call CountRows once when they finish. While
+            // the control is disposed, its rows go after its columns: nothing is left to count.
+            if (IsAddingRows || grdTargetSystems.Columns.Count == 0)
                 return;
 
             // Rows.Count includes the new-row placeholder, so more than 51 rows means more than 50
@@ -137,10 +139,11 @@ namespace CommonUtils
             {
                 MessageBox.Show("Only 50 systems may be targeted at a time during the trial version.");
 
-                for (int i = 48; i <= grdTargetSystems.Rows.Count - 1; i++)
-                {
-                    grdTargetSystems.Rows.RemoveAt(i);
-                }
+                // The entries past the 50th go; the new-row placeholder stays last.
+                IsAddingRows = true;
+                while (grdTargetSystems.Rows.Count > 51)
+                    grdTargetSystems.Rows.RemoveAt(50);
+                IsAddingRows = false;
             }
 
             // At least MaxCount + 1 rows means at least MaxCount entries plus the placeholder. A
@@ -150,10 +153,10 @@ namespace CommonUtils
                 MessageBox.Show(string.Format("Only {0} systems may be targeted at a time with the Standard version. Upgrade to the Pro version for additional features.",
                     MaxCount.ToString()));
 
-                for (int i = 98; i <= grdTargetSystems.Rows.Count - 1; i++)
-                {
-                    grdTargetSystems.Rows.RemoveAt(i);
-                }
+                IsAddingRows = true;
+                while (grdTargetSystems.Rows.Count > MaxCount + 1)
+                    grdTargetSystems.Rows.RemoveAt(MaxCount);
+                IsAddingRows = false;
             }
 
             // The count excludes the placeholder and uses group separators, so 1234 entries shows

@@ -108,11 +108,11 @@ namespace ActiveDirectoryTests
         /// <summary>
         /// The dialog of that type, once a modal ShowDialog on the UI thread has opened it.
         /// </summary>
-        public static T Dialog<T>() where T : Form
+        public static T Dialog<T>(Func<T, bool> which = null) where T : Form
         {
             for (int i = 0; i < 100; i++)
             {
-                T form = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.IsHandleCreated && f.Visible);
+                T form = Application.OpenForms.OfType<T>().FirstOrDefault(f => f.IsHandleCreated && f.Visible && (which == null || which(f)));
                 if (form != null)
                     return form;
                 Thread.Sleep(100);
