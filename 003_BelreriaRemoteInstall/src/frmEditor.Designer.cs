@@ -722,6 +722,7 @@ namespace Belreria.RemoteInstall
             // menuCommandLineOptions
             // 
             this.menuCommandLineOptions.Name = "contextMenuStrip1";
+            this.menuCommandLineOptions.ItemClicked += new System.Windows.Forms.ToolStripItemClickedEventHandler(this.menuCommandLineOptions_ItemClicked);
             this.menuCommandLineOptions.Size = new System.Drawing.Size(61, 4);
             // 
             // btnBrowseCopy

@@ -73,6 +73,14 @@ namespace Belreria.RemoteInstall
         }
 
         /// <summary>
+        /// A recent entry replaces the whole options text, as in the single-file step.
+        /// </summary>
+        private void menuCommandLineOptions_ItemClicked(object sender, ToolStripItemClickedEventArgs e)
+        {
+            txtCommandLineOptions.Text = e.ClickedItem.Text;
+        }
+
+        /// <summary>
         /// Gets the list of commmand line options that previously have been configured for various actions
         /// </summary>
         /// <returns>List of most recently used command line options</returns>
@@ -216,6 +224,8 @@ namespace Belreria.RemoteInstall
                         executeAction.FileToExecutePath = txtInstallFile.Text.Trim();
                         executeAction.CommandLineArgs = txtCommandLineOptions.Text.Trim();
                         executeAction.TimeOut = Convert.ToInt32(txtTimeout.Value);
+                        if (!string.IsNullOrEmpty(executeAction.CommandLineArgs))
+                            AddMRUCommandLineArgs(executeAction.CommandLineArgs);
                     }
                     catch (Exception) { /* error saving settings*/ }
                     break;

@@ -73,13 +73,17 @@ namespace Belreria.RemoteInstall
         }
 
         /// <summary>
-        /// Once startTime has passed, the TimeSpan is negative and FormatTimeSpan returns "", so
-        /// the label goes blank.
+        /// Once startTime has passed, the countdown is complete: CountdownComplete is raised (and
+        /// the timer stopped), and the label goes blank.
         /// </summary>
         private void tmrCountdown_Tick(object sender, EventArgs e)
         {
 
             TimeSpan t = startTime.Subtract(DateTime.Now);
+            if (t <= TimeSpan.Zero)
+            {
+                OnCountdownComplete(new EventArgs());
+            }
 
             string cntdowntext = "";
 

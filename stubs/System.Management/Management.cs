@@ -290,7 +290,7 @@ namespace System.Management
         /// <summary>
         /// Every drive path of the command line (C:\dir\prog.exe) becomes the target's folder
         /// (/HOST/C$/dir/prog.exe). A program that is neither there nor on PATH answers 9, Path
-        /// Not Found, as Win32_Process Create does.
+        /// Not Found, as Win32_Process Create does; a script runs through /bin/sh.
         /// </summary>
         internal static ManagementBaseObject Create(ManagementScope scope, string commandLine, string currentDirectory)
         {
@@ -304,6 +304,11 @@ namespace System.Management
             {
                 return ManagementBaseObject.Result(9);
             }
+            // A script copied to the target has no execute bit here: the shell reads it.
+            if (file.Contains("/") && IsScript(file))
+            {
+                mapped = "/bin/sh " + mapped;
+            }
             ProcessStartInfo info = new ProcessStartInfo("/bin/sh", "-c \"exec " + mapped.Replace("\\", "\\\\").Replace("\"", "\\\"") + "\"");
             info.UseShellExecute = false;
             info.WorkingDirectory = currentDirectory != null ? scope.ToLocal(currentDirectory) : scope.ToLocal("C:\\");
@@ -315,6 +320,15 @@ namespace System.Management
             ManagementBaseObject result = ManagementBaseObject.Result(0);
             result["ProcessId"] = (uint)process.Id;
             return result;
+        }
+
+        private static bool IsScript(string file)
+        {
+            byte[] start = new byte[2];
+            using (FileStream stream = File.OpenRead(file))
+            {
+                return stream.Read(start, 0, 2) == 2 && start[0] == '#' && start[1] == '!';
+            }
         }
     }
 
