@@ -4,6 +4,7 @@ using System.Linq;
 using System.Windows.Forms;
 using Belreria.RemoteInstall;
 using Belreria.RemoteInstall.Core;
+using Belreria.RemoteInstall.Core.Actions;
 using ProductRegistration;
 using Xunit;
 using static ActiveDirectoryTests.Ui;
@@ -154,6 +155,36 @@ namespace RemoteInstallTests
             Assert.Equal("Complete", Rows.Single().Status);
             string log = Get(() => My<Project>("project").ProjectRunner.Jobs.Single().Log);
             Assert.True(log.IndexOf("Beginning action Ping") < log.IndexOf("Beginning action Pause"));
+        }
+
+        [Fact]
+        public void SavedProgramOptionsComeBackInTheEditorsRecentMenu()
+        {
+            string options = "/quiet /log " + dir;
+            IActionBase action = new ExecuteProgramAction();
+            frmEditor editor = Shown(() => new frmEditor(ref action));
+            Run(() =>
+            {
+                Field<TextBox>(editor, "txtInstallFile").Text = @"C:\setup.exe";
+                Field<TextBox>(editor, "txtCommandLineOptions").Text = options;
+                Field<Button>(editor, "btnSave").PerformClick();
+            });
+            Assert.Equal(options, ((ExecuteProgramAction)action).CommandLineArgs);
+
+            IActionBase next = new ExecuteProgramAction();
+            editor = Shown(() => new frmEditor(ref next));
+            Run(() =>
+            {
+                typeof(Control).GetMethod("OnClick", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(Field<Label>(editor, "lblRecent"), new object[] { EventArgs.Empty });
+                ContextMenuStrip recent = Field<ContextMenuStrip>(editor, "menuCommandLineOptions");
+                ToolStripItem item = recent.Items.Cast<ToolStripItem>().Single(i => i.Text == options);
+                typeof(ToolStrip).GetMethod("OnItemClicked", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(recent, new object[] { new ToolStripItemClickedEventArgs(item) });
+                recent.Close();
+            });
+            Assert.Equal(options, Get(() => Field<TextBox>(editor, "txtCommandLineOptions").Text));
+            Run(() => editor.Close());
         }
 
         [Fact]
