@@ -63,6 +63,25 @@ Public Class LicensingTests
     End Sub
 
     <Fact>
+    Public Sub LicenceOtherThanATrialOpensOnTheDeActivationPanel()
+        ' No licence file: the licence is of type None, which the dialog treats as registered.
+        Dim val As New Validator(AppName, ProdID, Salt, LicenseStorageType.PerMachine, NewHashPath())
+        Assert.Equal(LicenseType.None, val.LicenseData.TypeOfLicense)
+        Ui(Sub()
+               Using frm As New frmRegistration(val, "http://purchase.example/", True)
+                   frm.Show()
+                   Dim btnNext = Find(Of Button)(frm, "btnNext")
+                   Assert.Equal("De-Activate", btnNext.Text)
+                   Assert.False(btnNext.Enabled)
+                   Assert.Equal(0, Find(Of Panel)(frm, "pnlDeActivate").Top)
+                   Find(Of MaskedTextBox)(frm, "txtProductKeyDeActivate").Text = "1234-5678-9ABC-DEF0"
+                   Assert.Equal(CheckOrX.CheckOrXType.X, Find(Of CheckOrX)(frm, "CheckOrX3").DisplayedIcon)
+                   Assert.False(btnNext.Enabled)
+               End Using
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MalformedKeyShowsTheCrossAndKeepsNextDisabled()
         Dim val As New Validator(AppName, ProdID, Salt, LicenseStorageType.PerMachine, NewHashPath())
         val.StartTrial(30)

@@ -141,6 +141,22 @@ namespace RemoteInstallTests
         }
 
         [Fact]
+        public void InstallerPackageRunsThroughMsiexec()
+        {
+            Targets("localhost");
+            Run(() =>
+            {
+                ucSingleFile single = My<ucSingleFile>("ucSingleFile1");
+                single.InstallFilePath = @"C:\pkg\app.msi";
+                single.CommandLineArgs = "/qn";
+            });
+            Next();
+            Next();
+            Assert.Equal(@"msiexec.exe /i C:\pkg\app.msi /qn", Get(() => Field<Label>(My<ucReviewSingle>("ucReviewSingle1"), "lblInstallCommand").Text));
+            Assert.Equal(@"Execute Program: msiexec.exe /i C:\pkg\app.msi /qn", Get(() => My<Project>("project").Tasks.Actions.Single().Action.ToString()));
+        }
+
+        [Fact]
         public void TaskListBuiltWithTheEditorRunsInOrder()
         {
             Targets("localhost");
