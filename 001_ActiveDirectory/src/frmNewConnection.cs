@@ -47,7 +47,8 @@ namespace ActiveDirectory
                     ? new DirectoryEntry(path)
                     : new DirectoryEntry(path, UserName, Password, AuthenticationTypes.Secure))
                 {
-                    lblError.Text = entry.Name;
+                    // Reading the entry binds to the domain, with the credentials when given.
+                    Guid bound = entry.Guid;
                 }
                 this.DialogResult = DialogResult.OK;
             }

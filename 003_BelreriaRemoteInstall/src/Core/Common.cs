@@ -12,19 +12,18 @@ namespace Belreria.RemoteInstall.Core
         private static readonly Common instance = new Common();
         private readonly object logLock = new object();
 
+        /// <summary>
+        /// The application log: BelreriaRemoteInstall.log in the temporary folder.
+        /// </summary>
+        private readonly string logPath = Path.Combine(Path.GetTempPath(), "BelreriaRemoteInstall.log");
+
         public static Common Instance
         {
             get { return instance; }
         }
 
-        /// <summary>
-        /// The application log: BelreriaRemoteInstall.log in the temporary folder.
-        /// </summary>
-        public string LogPath { get; private set; }
-
         private Common()
         {
-            LogPath = Path.Combine(Path.GetTempPath(), "BelreriaRemoteInstall.log");
         }
 
         /// <summary>
@@ -34,7 +33,7 @@ namespace Belreria.RemoteInstall.Core
         {
             lock (logLock)
             {
-                File.AppendAllText(LogPath, DateTime.Now.ToString() + ": " + message + Environment.NewLine);
+                File.AppendAllText(logPath, DateTime.Now.ToString() + ": " + message + Environment.NewLine);
             }
         }
 
