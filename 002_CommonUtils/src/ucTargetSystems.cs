@@ -126,37 +126,46 @@ namespace CommonUtils
         /// <summary>
         /// Updates the columnheader text to reflect the number of target systems.
         /// </summary>
-        private void CountRows()
+        private void CountRows(bool deferred = false)
         {
             // Bulk inserts suppress counting here and call CountRows once when they finish. While
             // the control is disposed, its rows go after its columns: nothing is left to count.
             if (IsAddingRows || grdTargetSystems.Columns.Count == 0)
                 return;
 
+            // A typed entry past a limit is still being committed when the grid adds its new row,
+            // and removing rows then breaks the grid: the limits apply once it has finished.
+            if (!deferred && (IsTrial && grdTargetSystems.Rows.Count > 51 || MaxCount > 0 && grdTargetSystems.RowCount > MaxCount + 1))
+            {
+                BeginInvoke(new Action(() => CountRows(true)));
+                return;
+            }
+
             // Rows.Count includes the new-row placeholder, so more than 51 rows means more than 50
             // entries.
             if (IsTrial && grdTargetSystems.Rows.Count > 51)
             {
-                MessageBox.Show("Only 50 systems may be targeted at a time during the trial version.");
-
-                // The entries past the 50th go; the new-row placeholder stays last.
+                // The entries past the 50th go first, so a count that runs while the message is
+                // open finds nothing more to take away; the new-row placeholder stays last.
                 IsAddingRows = true;
                 while (grdTargetSystems.Rows.Count > 51)
                     grdTargetSystems.Rows.RemoveAt(50);
                 IsAddingRows = false;
+
+                MessageBox.Show("Only 50 systems may be targeted at a time during the trial version.");
             }
 
-            // At least MaxCount + 1 rows means at least MaxCount entries plus the placeholder. A
-            // MaxCount of 0 disables this check.
-            if (MaxCount > 0 && grdTargetSystems.RowCount >= MaxCount + 1)
+            // More than MaxCount + 1 rows means more than MaxCount entries plus the placeholder, as
+            // for the trial above. A MaxCount of 0 disables this check.
+            if (MaxCount > 0 && grdTargetSystems.RowCount > MaxCount + 1)
             {
-                MessageBox.Show(string.Format("Only {0} systems may be targeted at a time with the Standard version. Upgrade to the Pro version for additional features.",
-                    MaxCount.ToString()));
-
                 IsAddingRows = true;
                 while (grdTargetSystems.Rows.Count > MaxCount + 1)
                     grdTargetSystems.Rows.RemoveAt(MaxCount);
                 IsAddingRows = false;
+
+                MessageBox.Show(string.Format("Only {0} systems may be targeted at a time with the Standard version. Upgrade to the Pro version for additional features.",
+                    MaxCount.ToString()));
             }
 
             // The count excludes the placeholder and uses group separators, so 1234 entries shows
@@ -345,11 +354,16 @@ namespace CommonUtils
                 }
 
                 // Set before the loop so the RowsAdded handler skips CountRows for each inserted
-                // row. Every exit from the loop must clear it again and call CountRows once, or
-                // the header count stays stale and later row changes are never counted.
+                // row. Every exit from the loop goes on below, which clears it again, counts once
+                // and resumes the layout.
                 IsAddingRows = true;
                 foreach (string line in lines)
                 {
+                    // Whitespace-only lines are dropped before the limits are checked, so a blank
+                    // last line (text ending in a newline) is never counted against them.
+                    if (string.IsNullOrEmpty(line.Trim()))
+                        continue;
+
                     // Rechecked for each line so a long paste stops at the limit. For example, a
                     // trial grid with 49 entries (50 rows with the new row) and 5 incoming lines
                     // gains one entry and then stops at 50.
@@ -357,9 +371,7 @@ namespace CommonUtils
                     {
                         UseWaitCursor = false;
                         MessageBox.Show("Only 50 systems may be targeted at a time during the trial version.");
-                        IsAddingRows = false;
-                        CountRows();
-                        return;
+                        break;
                     }
 
                     if (MaxCount > 0 && grdTargetSystems.RowCount >= MaxCount + 1)
@@ -367,13 +379,11 @@ namespace CommonUtils
                         UseWaitCursor = false;
                         MessageBox.Show(string.Format("Only {0} systems may be targeted at a time with the Standard version. Upgrade to the Pro version for additional features.",
                             MaxCount.ToString()));
-                        IsAddingRows = false;
-                        CountRows();
-                        return;
+                        break;
                     }
 
-                    // Whitespace-only lines are dropped and kept lines are trimmed. This also
-                    // strips the '\r' left behind when pasted text is split on '\n'.
+                    // Kept lines are trimmed. This also strips the '\r' left behind when pasted
+                    // text is split on '\n'.
                     if (!string.IsNullOrEmpty(line.Trim()))
                     {
                         // In append mode iRow starts at 0, so new lines go to the top of the grid.

@@ -33,6 +33,8 @@ namespace Belreria.RemoteInstall
             this.Text = Program.AppName;
             // A trial licence caps the target list at 50.
             ucTargetSystems1.IsTrial = validator.IsTrial;
+            // A Standard licence caps it at 100; any other has no cap of its own.
+            ucTargetSystems1.MaxCount = validator.LicenseData.TypeOfLicense == LicenseType.Standard ? 100 : 0;
             cboActionType.Items.AddRange(new object[] { new ExecuteProgramAction(), new CopyFilesAction(), new DeleteFilesAction(), new PingAction(),
                 new PauseAction(), new WaitForComputerAction(), new LogOffAction(), new ShutdownAction() });
             cboActionType.SelectedIndex = 0;

@@ -138,6 +138,35 @@ namespace CommonUtilsTests
             Assert.Contains("Only 50 systems", message);
             Assert.Equal(50, Entries(targets).Length);
 
+            // Exactly 50 lines, ending in a newline as Copy All leaves them, fit without a word.
+            targets = Hosted<ucTargetSystems>();
+            Run(() => { targets.IsTrial = true; Clipboard.SetText(string.Join("\r\n", Enumerable.Range(1, 50).Select(i => "pc" + i)) + "\r\n"); });
+            Post(() => Field<Button>(targets, "btnPaste").PerformClick());
+            WaitFor(() => targets.Computers.Count == 50);
+            Assert.False(Get(() => Application.OpenForms.Cast<Form>().Any(f => f.GetType().Name == "MessageBoxForm")));
+
+            // A 51st entry typed into the new row, and committed by moving on, is taken away
+            // again and the grid goes on working.
+            Exception error = null;
+            message = ClickAndCloseMessage(() =>
+            {
+                try
+                {
+                    DataGridView grid = Grid(targets);
+                    grid.CurrentCell = grid.Rows[50].Cells[0];
+                    grid.BeginEdit(true);
+                    grid.EditingControl.Text = "pc51";
+                    grid.CurrentCell = grid.Rows[0].Cells[0];
+                }
+                catch (Exception e) { error = e; }
+            });
+            Assert.Null(error);
+            Assert.Contains("Only 50 systems", message);
+            WaitFor(() => targets.Computers.Count == 50);
+            Run(() => Grid(targets).CurrentCell = Grid(targets).Rows[50].Cells[0]);
+            Click(targets, "btnSortDesc");
+            Assert.Equal("pc9", Entries(targets)[0]);
+
             // A row typed past the limit is taken away again.
             targets = WithEntries("a", "b", "c");
             Run(() => targets.MaxCount = 3);

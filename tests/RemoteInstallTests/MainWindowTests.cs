@@ -310,5 +310,20 @@ namespace RemoteInstallTests
             Assert.Equal("tpOptions", Step);
             Assert.StartsWith("Enter the user name", Get(() => My<Label>("lblError").Text));
         }
+
+        [Fact]
+        public void TheTargetListsCapFollowsTheLicence()
+        {
+            CommonUtils.ucTargetSystems targets = My<CommonUtils.ucTargetSystems>("ucTargetSystems1");
+            Assert.True(Get(() => targets.IsTrial));
+            Assert.Equal(0, Get(() => targets.MaxCount));
+
+            Validator standard = new Validator("Tests", 42017, "Tests", LicenseStorageType.PerMachine,
+                Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"), "42017.hash"));
+            standard.LicenseData.TypeOfLicense = LicenseType.Standard;
+            frmMain other = Shown(() => new frmMain(standard));
+            Assert.Equal(100, Get(() => Field<CommonUtils.ucTargetSystems>(other, "ucTargetSystems1").MaxCount));
+            Run(() => other.Close());
+        }
     }
 }
