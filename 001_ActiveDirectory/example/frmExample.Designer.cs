@@ -55,6 +55,7 @@ namespace ADBrowserExample
             this.adTreeControl1.Name = "adTreeControl1";
             this.adTreeControl1.TabIndex = 0;
             this.adTreeControl1.SelectedPathChanged += new System.EventHandler<ActiveDirectory.Events.SelectedPathChangedEventArgs>(this.adTreeControl1_SelectedPathChanged);
+            this.adTreeControl1.RootChanged += new System.EventHandler<ActiveDirectory.Events.RootChangedEventArgs>(this.adTreeControl1_RootChanged);
             this.adTreeControl1.SearchRequested += new System.EventHandler<ActiveDirectory.Events.SearchRequestedEventArgs>(this.SearchRequested);
             // 
             // adWindowControl1

@@ -25,6 +25,14 @@ namespace ADBrowserExample
             adWindowControl1.BeginDisplayContent(e.Path);
         }
 
+        /// <summary>
+        /// A new root (the first, or one from New Connection) is shown in the window.
+        /// </summary>
+        private void adTreeControl1_RootChanged(object sender, RootChangedEventArgs e)
+        {
+            adWindowControl1.BeginDisplayContent(e.RootPath);
+        }
+
         private void adWindowControl1_WindowItemDoubleClicked(object sender, WindowItemDoubleClickedEventArgs e)
         {
             adTreeControl1.SelectPathFromCurrentNode(e.ADObjectClicked.Name, e.ADObjectClicked.Path);

@@ -547,6 +547,10 @@ namespace ActiveDirectory
                         case ADObjectCategory.Container:
                             searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)(objectClass=builtinDomain))";
                             break;
+                        case ADObjectCategory.User:
+                            // Computer objects are of class user too.
+                            searcher.Filter = "(&(objectClass=user)(!(objectClass=computer)))";
+                            break;
                         default:
                             searcher.Filter = "(objectClass=" + objectCategory.ToString() + ")";
                             break;
@@ -679,6 +683,10 @@ namespace ActiveDirectory
                                 break;
                             case ADObjectCategory.Container:
                                 searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)(objectClass=builtinDomain))";
+                                break;
+                            case ADObjectCategory.User:
+                                searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)" +
+                                                  "(&(objectClass=user)(!(objectClass=computer))))";
                                 break;
                             default:
                                 // For other categories: the containers, to browse through, or
@@ -1707,11 +1715,9 @@ namespace ActiveDirectory
 
         public static string ConvertGuidToDn(string GUID)
         {
-            DirectoryEntry ent = new DirectoryEntry();
-            string objectGUID = ent.NativeGuid;
-
-            DirectoryEntry user = new DirectoryEntry("LDAP://{GUID=" + objectGUID + ">");
-            return user.Path.Remove(0, 7);
+            DirectoryEntry user = new DirectoryEntry("LDAP://<GUID=" + GUID + ">");
+            // The entry keeps the GUID path it was bound by: its DN is an attribute.
+            return user.Properties["distinguishedName"].Value.ToString();
         }
 
         public static bool ADObjectExist(string GUID)

@@ -120,6 +120,10 @@ namespace ActiveDirectory
 
             ((ToolStripButton)this.toolStrip1.Items["btnDetailsView"]).Checked = true;
 
+            // Mono lays out the quick filter's text box at its preferred width, which is 0 for a
+            // text box: it keeps at least the designer's width, 150.
+            this.txtSearch.TextBox.MinimumSize = new System.Drawing.Size(150, 0);
+
             // The quick filter reacts to every text change, including the clear done by
             // ClearListViewFilter.
             this.txtSearch.TextChanged += this.txtSearch_TextChanged;
@@ -135,6 +139,11 @@ namespace ActiveDirectory
         /// </summary>
         private CancellationTokenSource tokenSource = null;
         private CancellationToken token;
+
+        /// <summary>
+        /// The container load asked for last
+        /// </summary>
+        private Task displayTask = Task.CompletedTask;
 
         /// <summary>
         /// Global events for filtering via textbox
@@ -345,6 +354,11 @@ namespace ActiveDirectory
 
                 this.InvokeIfRequired(x =>
                 {
+                    // A filter for text that the box no longer holds (typed over or cleared while
+                    // it ran) leaves the list alone.
+                    if (filter != this.txtSearch.Text)
+                        return;
+
                     List<ListViewItem> matched = new List<ListViewItem>();
                     if (this.CachedListViewItems.ContainsKey(this.CurrentADPath))
                     {
@@ -505,11 +519,12 @@ namespace ActiveDirectory
             token.ThrowIfCancellationRequested();
 
             // Passing the token means the task never runs if cancellation comes before it is
-            // scheduled.
-            var cr = Task.Factory.StartNew(() =>
+            // scheduled. Loads share listViewItems, so each one starts only when the one asked for
+            // before it has ended, and the container asked for last is the one shown.
+            var cr = this.displayTask = this.displayTask.ContinueWith(t =>
             {
                 this.DisplayContent(adPath);
-            }, token);
+            }, token, TaskContinuationOptions.LazyCancellation, TaskScheduler.Default);
         }
 
         /// <summary>
@@ -1040,6 +1055,25 @@ namespace ActiveDirectory
         /// <param name="e"></param>
         private void btnExport_Click(object sender, EventArgs e)
         {
+            using (SaveFileDialog dialog = new SaveFileDialog { Filter = "CSV files (*.csv)|*.csv|All files (*.*)|*.*", DefaultExt = "csv" })
+            {
+                if (dialog.ShowDialog() != DialogResult.OK)
+                {
+                    return;
+                }
+
+                // The shown columns in their order: a header row, then a row an item, each cell
+                // quoted with its quotes doubled.
+                Func<string, string> quoted = text => "\"" + (text ?? "").Replace("\"", "\"\"") + "\"";
+                var columns = this.lvADItems.Columns.Cast<ColumnHeader>().OrderBy(c => c.DisplayIndex).ToList();
+                StringBuilder sb = new StringBuilder();
+                sb.AppendLine(string.Join(",", columns.Select(c => quoted(c.Text))));
+                foreach (ListViewItem item in this.lvADItems.Items)
+                {
+                    sb.AppendLine(string.Join(",", columns.Select(c => quoted(c.Index < item.SubItems.Count ? item.SubItems[c.Index].Text : ""))));
+                }
+                System.IO.File.WriteAllText(dialog.FileName, sb.ToString());
+            }
         }
 
         /// <summary>
@@ -1346,10 +1380,11 @@ namespace ActiveDirectory
             frmColumnChooser frm = new frmColumnChooser(this.AvailableColumns.OrderBy(x=>x.Order).ToList(), this.UsedColumns.OrderBy(x=>x.Order).ToList());
             if(frm.ShowDialog() == DialogResult.OK)
             {
-                // Both lists come back from the chooser. The refresh drops the current container's
-                // cache entry so its items are rebuilt with the new columns.
+                // Both lists come back from the chooser. Every cached container was built with the
+                // old columns, so the whole cache goes and the refresh rebuilds the current one.
                 this.UsedColumns = frm.SelectedColumns;
                 this.AvailableColumns = frm.AvailableColumns;
+                this.CachedListViewItems.Clear();
                 this.RefreshDisplayedContent();
             }
 

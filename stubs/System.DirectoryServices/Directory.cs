@@ -4,9 +4,9 @@
 // the environment variable AD_DIRECTORY_FILE names, else directory.ldif beside this assembly.
 // Paths are LDAP://server/DN, LDAP://DN, LDAP://domain (its root), LDAP://RootDSE and
 // LDAP://<GUID=...>; the server must be the domain's DNS name or a host in it. Searches evaluate
-// RFC 4515 filters over base, one-level and subtree scopes; binary attributes come as byte[] and
-// integers as int. A bind with a user name is checked against the directory's users
-// (sAMAccountName, userPrincipalName or DOMAIN\name, and userPassword).
+// RFC 4515 filters over base, one-level and subtree scopes; binary attributes come as byte[],
+// integers as int and generalized times as DateTime. A bind with a user name is checked against
+// the directory's users (sAMAccountName, userPrincipalName or DOMAIN\name, and userPassword).
 using System.Collections;
 using System.Collections.Generic;
 using System.IO;
@@ -126,12 +126,16 @@ namespace System.DirectoryServices
         }
 
         /// <summary>
-        /// Integers are int (long past its range), SIDs in their S-1-... form become bytes.
+        /// Integers are int (long past its range), SIDs in their S-1-... form become bytes, and
+        /// generalized times (whenCreated: 20230412081500.0Z) become UTC dates.
         /// </summary>
         private static object Typed(string name, string text)
         {
             if (name.Equals("objectSid", StringComparison.OrdinalIgnoreCase))
                 return Sid.ToBytes(text);
+            if (Regex.IsMatch(text, @"^\d{14}\.\dZ$"))
+                return DateTime.ParseExact(text, "yyyyMMddHHmmss.f'Z'", Globalization.CultureInfo.InvariantCulture,
+                    Globalization.DateTimeStyles.AssumeUniversal | Globalization.DateTimeStyles.AdjustToUniversal);
             if (DistinguishedNames.Contains(name, StringComparer.OrdinalIgnoreCase) || !Regex.IsMatch(text, @"^-?\d{1,19}$"))
                 return text;
             int i;

@@ -76,7 +76,14 @@ namespace ActiveDirectoryTests
         [Fact]
         public void WindowListsAContainersObjectsWithTheirKindAndTheQuickFilterNarrowsIt()
         {
-            ADWindowControl window = Showing(Branch);
+            // Two containers asked for in quick succession: the window ends with the second's
+            // objects only, and each container's cache holds its own.
+            ADWindowControl window = Hosted<ADWindowControl>();
+            Run(() => { window.BeginDisplayContent(Root); window.BeginDisplayContent(Branch); });
+            WaitFor(() => Field<ToolStripStatusLabel>(window, "lblItemCount").Text == "7 items found");
+            Dictionary<string, List<ListViewItem>> cache = Field<Dictionary<string, List<ListViewItem>>>(window, "CachedListViewItems");
+            Assert.Equal(new[] { "Branch", "Users" }, Get(() => cache[Root].Select(i => i.Text).OrderBy(t => t).ToArray()));
+            Assert.Equal(7, Get(() => cache[Branch].Count));
             Dictionary<string, ListViewItem> items = ItemsOf(window);
             Assert.Equal(7, items.Count);
             Assert.Equal("Person Disabled", items["Ben"].SubItems[1].Text);
@@ -89,6 +96,32 @@ namespace ActiveDirectoryTests
             Run(() => Field<ToolStripTextBox>(window, "txtSearch").Text = "pc");
             WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 1);
             Assert.Equal("PC1", ItemsOf(window).Keys.Single());
+
+            // A filter overtaken by the clear does not empty the list afterwards.
+            Run(() => { Field<ToolStripTextBox>(window, "txtSearch").Text = "xyz"; Field<ToolStripTextBox>(window, "txtSearch").Text = ""; });
+            WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 7);
+            System.Threading.Thread.Sleep(500);
+            Assert.Equal(7, ItemsOf(window).Count);
+        }
+
+        [Fact]
+        public void ExportWritesTheShownColumnsAsCsv()
+        {
+            string file = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".csv");
+            ADWindowControl window = Showing(Branch);
+            Post(() => Field<ToolStripButton>(window, "btnExport").PerformClick());
+            // Mono's file dialog: its file name box is the combo box that takes typing.
+            Form dialog = Dialog<Form>(f => f.GetType().Name == "DialogForm");
+            dialog.Invoke(new Action(() =>
+            {
+                dialog.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle != ComboBoxStyle.DropDownList).Text = file;
+                ((Button)dialog.AcceptButton).PerformClick();
+            }));
+            WaitFor(() => System.IO.File.Exists(file));
+            string[] lines = System.IO.File.ReadAllLines(file);
+            Assert.Equal("\"Name\",\"Type\",\"Description\"", lines[0]);
+            Assert.Equal(8, lines.Length);
+            Assert.Contains("\"Staff\",\"Global Security Group\",\"\"", lines);
         }
     }
 }

@@ -24,6 +24,7 @@ namespace ActiveDirectoryTests
             ListViewItem account = Get(() => Field<ListView>(ann, "lvProperties").Items.Cast<ListViewItem>().Single(i => i.SubItems[1].Text == "userAccountControl"));
             Assert.Equal("User-Account-Control", account.Text);
             Assert.Equal("512", account.SubItems[2].Text);
+            Assert.Equal(new DateTime(2023, 4, 12, 8, 15, 0).ToString(), Get(() => Field<ListView>(ann, "lvProperties").Items.Cast<ListViewItem>().Single(i => i.SubItems[1].Text == "whenCreated").SubItems[2].Text));
             Assert.Equal(new object[] { "Staff" }, Get(() => Field<ListBox>(ann, "lstGroups").Items.Cast<object>().ToArray()));
             Assert.False(Get(() => Field<Label>(ann, "lblDisabled").Visible));
 
@@ -77,7 +78,10 @@ namespace ActiveDirectoryTests
                 .GetType("ActiveDirectory.Properties.Settings").GetProperty("Default").GetValue(null);
             try
             {
+                // Branch is visited before the change, Root during it.
                 ADWindowControl window = Showing(Branch);
+                Run(() => window.BeginDisplayContent(Root));
+                WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 2);
                 Post(() => Field<ToolStripButton>(window, "btnChooseColumns").PerformClick());
                 frmColumnChooser chooser = Dialog<frmColumnChooser>();
                 chooser.Invoke(new Action(() =>
@@ -87,7 +91,9 @@ namespace ActiveDirectoryTests
                     Field<Button>(chooser, "btnAdd").PerformClick();
                     Field<Button>(chooser, "btnOK").PerformClick();
                 }));
-                WaitFor(() => Field<ListView>(window, "lvADItems").Columns.ContainsKey("mail") && Field<ListView>(window, "lvADItems").Items.Count == 7);
+                WaitFor(() => Field<ListView>(window, "lvADItems").Columns.ContainsKey("mail") && Field<ListView>(window, "lvADItems").Items.Count == 2);
+                Run(() => window.BeginDisplayContent(Branch));
+                WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 7);
                 Assert.Equal("ann@test.local", ItemsOf(window)["Ann"].SubItems[3].Text);
 
                 // A new window, as after a restart, reads the columns from the settings.
@@ -126,9 +132,11 @@ namespace ActiveDirectoryTests
             frmExample example = Shown(() => new frmExample());
             ADTreeControl tree = Field<ADTreeControl>(example, "adTreeControl1");
             WaitFor(() => Tree(tree).Nodes.Count == 1 && Tree(tree).Nodes[0].Nodes.Count == 2);
-            Run(() => Tree(tree).SelectedNode = Node(Tree(tree).Nodes[0], "Branch"));
+            // The new root shows in the window, as after New Connection.
             ADWindowControl window = Field<ADWindowControl>(example, "adWindowControl1");
-            WaitForLoad(window);
+            WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 2);
+            Run(() => Tree(tree).SelectedNode = Node(Tree(tree).Nodes[0], "Branch"));
+            WaitFor(() => Field<ListView>(window, "lvADItems").Items.Count == 7);
             Assert.Equal(7, ItemsOf(window).Count);
         }
     }

@@ -36,6 +36,11 @@ namespace ActiveDirectoryTests
             var oneLevel = ADProvider.GetObjectsFromPath(Branch, SearchScope.OneLevel, CancellationToken.None, null, ADObjectCategory.Computer);
             Assert.Equal(new[] { "PC1", "SRV1" }, oneLevel.Select(c => c.Name).OrderBy(n => n).ToArray());
             Assert.Equal("Staff", ADProvider.GetObjectsFromPath(Root, SearchScope.Subtree, CancellationToken.None, null, ADObjectCategory.Group).Single().Name);
+            // Computers are of class user too, and are left out of a search for users.
+            var users = ADProvider.GetObjectsFromPath(Branch, SearchScope.Subtree, CancellationToken.None, null, ADObjectCategory.User);
+            Assert.Equal(new[] { "Ann", "Ben" }, users.Select(c => c.Name).OrderBy(n => n).ToArray());
+            var userResults = ADProvider.GetSearchResultsFromPath(Branch, SearchScope.OneLevel, null, ADObjectCategory.User);
+            Assert.Equal(new[] { "Ann", "Ben", "Sub" }, userResults.Cast<SearchResult>().Select(r => r.Properties["name"][0].ToString()).OrderBy(n => n).ToArray());
 
             // Containers to browse through, or objects of the category.
             var children = ADProvider.GetSearchResultsFromPath(Branch, SearchScope.OneLevel, null, ADObjectCategory.PrintQueue);
@@ -60,6 +65,13 @@ namespace ActiveDirectoryTests
             Assert.Equal("Never expires", ADProvider.ProperlyFormatted(long.MaxValue));
             DirectoryEntry ann = new DirectoryEntry("LDAP://test.local/CN=Ann,OU=Branch,DC=test,DC=local");
             Assert.Equal("S-1-5-21-1-2-3-1001", ADProvider.ProperlyFormatted(ann.Properties["objectSid"][0]));
+        }
+
+        [Fact]
+        public void GuidAndDnConvertBothWays()
+        {
+            string guid = ADProvider.ConvertDNtoGUID("LDAP://test.local/CN=Ann,OU=Branch,DC=test,DC=local");
+            Assert.Equal("CN=Ann,OU=Branch,DC=test,DC=local", ADProvider.ConvertGuidToDn(guid));
         }
     }
 }
