@@ -148,8 +148,10 @@ namespace Belreria.RemoteInstall
                         txtInstallFile.Text = executeAction.FileToExecutePath;
                         txtCommandLineOptions.Text = executeAction.CommandLineArgs;
                         // Negative timeouts are shown as 0, the control's minimum, which the
-                        // tooltip describes as no timeout. Values above 999 still throw.
-                        txtTimeout.Value = executeAction.TimeOut > 0 ? executeAction.TimeOut : 0;
+                        // tooltip describes as no timeout. TimeOut is in minutes: whole hours show
+                        // in Hour(s). Values above 999 of the unit still throw.
+                        ddTimeoutType.SelectedIndex = executeAction.TimeOut > 0 && executeAction.TimeOut % 60 == 0 ? 1 : 0;
+                        txtTimeout.Value = executeAction.TimeOut > 0 ? executeAction.TimeOut / (ddTimeoutType.SelectedIndex == 1 ? 60 : 1) : 0;
                     }
                     catch (Exception) {/* error occurred getting the current values */ }
                     break;
@@ -223,7 +225,7 @@ namespace Belreria.RemoteInstall
                     {
                         executeAction.FileToExecutePath = txtInstallFile.Text.Trim();
                         executeAction.CommandLineArgs = txtCommandLineOptions.Text.Trim();
-                        executeAction.TimeOut = Convert.ToInt32(txtTimeout.Value);
+                        executeAction.TimeOut = Convert.ToInt32(txtTimeout.Value) * (ddTimeoutType.SelectedIndex == 1 ? 60 : 1);
                         if (!string.IsNullOrEmpty(executeAction.CommandLineArgs))
                             AddMRUCommandLineArgs(executeAction.CommandLineArgs);
                     }

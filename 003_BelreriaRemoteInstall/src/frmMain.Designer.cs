@@ -409,20 +409,19 @@ namespace Belreria.RemoteInstall
             this.tpReview.Controls.Add(this.ucReviewSingle1);
             this.tpReview.Controls.Add(this.ucReviewTaskList1);
             this.tpReview.Name = "tpReview";
+            this.tpReview.Padding = new System.Windows.Forms.Padding(8);
             this.tpReview.Text = "Review";
             // 
             // ucReviewSingle1
             // 
-            this.ucReviewSingle1.Location = new System.Drawing.Point(8, 8);
+            this.ucReviewSingle1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.ucReviewSingle1.Name = "ucReviewSingle1";
-            this.ucReviewSingle1.Size = new System.Drawing.Size(575, 275);
             this.ucReviewSingle1.TabIndex = 0;
             // 
             // ucReviewTaskList1
             // 
-            this.ucReviewTaskList1.Location = new System.Drawing.Point(8, 8);
+            this.ucReviewTaskList1.Dock = System.Windows.Forms.DockStyle.Fill;
             this.ucReviewTaskList1.Name = "ucReviewTaskList1";
-            this.ucReviewTaskList1.Size = new System.Drawing.Size(575, 275);
             this.ucReviewTaskList1.TabIndex = 1;
             this.ucReviewTaskList1.Visible = false;
             // 
@@ -448,6 +447,7 @@ namespace Belreria.RemoteInstall
             this.tpProgress.Controls.Add(this.btnCancelRun);
             this.tpProgress.Controls.Add(this.grdProgress);
             this.tpProgress.Name = "tpProgress";
+            this.tpProgress.Size = new System.Drawing.Size(784, 487);
             this.tpProgress.Text = "Progress";
             // 
             // lblOverall

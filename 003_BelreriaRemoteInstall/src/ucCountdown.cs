@@ -21,14 +21,23 @@ namespace Belreria.RemoteInstall
         {
             this.startTime = startTime;
             lblStartDate.Text = startTime.ToString();
+            // Mono scales the time-left label below the height of its 24 px font, and then paints
+            // none of its text: it gets the height that the font needs.
+            lblCountdown.Height = lblCountdown.PreferredHeight;
             tmrCountdown.Start();
         }
 
         private void btnCancel_Click(object sender, EventArgs e)
         {
+            // The countdown waits for the answer, so the start time cannot pass behind it.
+            tmrCountdown.Stop();
             if (MessageBox.Show("Are you sure you want to Cancel?", "Really Cancel?", MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes)
             {
                 OnCountdownCancelled(new EventArgs());
+            }
+            else
+            {
+                tmrCountdown.Start();
             }
         }
 
@@ -66,9 +75,14 @@ namespace Belreria.RemoteInstall
 
         private void btnStartNow_Click(object sender, EventArgs e)
         {
+            tmrCountdown.Stop();
             if (MessageBox.Show("Are you sure you want to start the execution right now?", "Really Begin?", MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes)
             {
                 OnCountdownComplete(new EventArgs());
+            }
+            else
+            {
+                tmrCountdown.Start();
             }
         }
 

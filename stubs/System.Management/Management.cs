@@ -94,9 +94,13 @@ namespace System.Management
             return drive + "\\" + (slash < 0 ? "" : rest.Substring(slash + 1).Replace('/', '\\'));
         }
 
+        /// <summary>
+        /// The drive folders, C$ and the like. A lower-case c$ is the same share, linked to C$
+        /// (see with-stubs), and is not listed again.
+        /// </summary>
         internal IEnumerable<string> Drives()
         {
-            return Directory.GetDirectories(Root).Where(d => Regex.IsMatch(Path.GetFileName(d), @"^[A-Za-z]\$$"));
+            return Directory.GetDirectories(Root).Where(d => Regex.IsMatch(Path.GetFileName(d), @"^[A-Z]\$$"));
         }
     }
 

@@ -33,6 +33,7 @@ namespace RemoteInstallTests
             Run(() => main.Close());
             if (Directory.Exists("/localhost/C$/" + dir))
                 Directory.Delete("/localhost/C$/" + dir, true);
+            File.Delete("/localhost/C$/temp/" + dir + ".sh.out");
         }
 
         private T My<T>(string name)
@@ -102,10 +103,11 @@ namespace RemoteInstallTests
         /// <summary>
         /// Answers Yes to the confirmation that the clicked button asks for.
         /// </summary>
-        private static void ClickAndConfirm(Action click)
+        private static void ClickAndConfirm(Action click, int waitMilliseconds = 0)
         {
             Post(click);
             Form message = Dialog<Form>(f => f.GetType().Name == "MessageBoxForm");
+            System.Threading.Thread.Sleep(waitMilliseconds);
             message.Invoke(new Action(() => message.Controls.OfType<Button>().Single(b => b.Text.Replace("&", "") == "Yes").PerformClick()));
         }
 
@@ -114,26 +116,26 @@ namespace RemoteInstallTests
         {
             string source = Path.Combine(Path.GetTempPath(), dir);
             Directory.CreateDirectory(source);
-            File.WriteAllText(Path.Combine(source, "setup.sh"), "#!/bin/sh\necho \"$1\" > \"$(dirname \"$0\")/ran.txt\"\n");
+            File.WriteAllText(Path.Combine(source, dir + ".sh"), "#!/bin/sh\necho \"$1\" > \"$0.out\"\n");
 
+            // To the default Copy To, c:\temp, the target's C$ share.
             Targets("localhost");
             Run(() =>
             {
                 ucSingleFile single = My<ucSingleFile>("ucSingleFile1");
-                single.InstallFilePath = Path.Combine(source, "setup.sh");
+                single.InstallFilePath = Path.Combine(source, dir + ".sh");
                 single.CopyFile = true;
-                single.CopyDestination = @"C:\" + dir;
                 single.Overwrite = true;
                 single.DeleteWhenDone = true;
                 single.CommandLineArgs = "/quiet";
             });
             Next();
             Next();
-            Assert.Contains("Copy file to C:\\" + dir + ", overwrite, and delete", Get(() => Field<Label>(My<ucReviewSingle>("ucReviewSingle1"), "lblCopyOptions").Text));
+            Assert.Contains("Copy file to c:\\temp, overwrite, and delete", Get(() => Field<Label>(My<ucReviewSingle>("ucReviewSingle1"), "lblCopyOptions").Text));
             StartAndWait();
 
-            Assert.Equal("/quiet", File.ReadAllText("/localhost/C$/" + dir + "/ran.txt").Trim());
-            Assert.False(File.Exists("/localhost/C$/" + dir + "/setup.sh"));
+            Assert.Equal("/quiet", File.ReadAllText("/localhost/C$/temp/" + dir + ".sh.out").Trim());
+            Assert.False(File.Exists("/localhost/C$/temp/" + dir + ".sh"));
             InProgressGridViewModel row = Rows.Single();
             Assert.Equal("Complete", row.Status);
             Assert.True(row.IsComplete);
@@ -183,9 +185,16 @@ namespace RemoteInstallTests
             {
                 Field<TextBox>(editor, "txtInstallFile").Text = @"C:\setup.exe";
                 Field<TextBox>(editor, "txtCommandLineOptions").Text = options;
+                Field<NumericUpDown>(editor, "txtTimeout").Value = 2;
+                Field<ComboBox>(editor, "ddTimeoutType").SelectedItem = "Hour(s)";
                 Field<Button>(editor, "btnSave").PerformClick();
             });
             Assert.Equal(options, ((ExecuteProgramAction)action).CommandLineArgs);
+            Assert.Equal(120, ((ExecuteProgramAction)action).TimeOut);
+            editor = Shown(() => new frmEditor(ref action));
+            Assert.Equal("Hour(s)", Get(() => Field<ComboBox>(editor, "ddTimeoutType").SelectedItem));
+            Assert.Equal(2, Get(() => Field<NumericUpDown>(editor, "txtTimeout").Value));
+            Run(() => editor.Close());
 
             IActionBase next = new ExecuteProgramAction();
             editor = Shown(() => new frmEditor(ref next));
@@ -239,15 +248,30 @@ namespace RemoteInstallTests
             Targets("localhost");
             AddAction("Pause", Pause);
             Next();
-            Run(() => { My<CheckBox>("chkSchedule").Checked = true; My<DateTimePicker>("dtpStart").Value = DateTime.Now.AddMinutes(10); });
+            // The start time passes while Cancel's question is open: Yes leaves nothing run.
+            Run(() => { My<CheckBox>("chkSchedule").Checked = true; My<DateTimePicker>("dtpStart").Value = DateTime.Now.AddSeconds(2); });
             Next();
             Next();
             Assert.Equal("tpCountdown", Step);
-            ClickAndConfirm(() => Field<Button>(My<ucCountdown>("ucCountdown1"), "btnCancel").PerformClick());
+            ClickAndConfirm(() => Field<Button>(My<ucCountdown>("ucCountdown1"), "btnCancel").PerformClick(), 3000);
             WaitFor(() => My<TabControl>("tcSteps").SelectedTab.Name == "tpReview");
             Assert.Empty(Rows);
 
+            // It passes while Start Now's question is open: Yes starts one run.
             Run(() => My<Button>("btnBack").PerformClick());
+            Run(() => My<DateTimePicker>("dtpStart").Value = DateTime.Now.AddSeconds(2));
+            Next();
+            Next();
+            int runs = 0;
+            Get(() => My<Project>("project")).ProjectComplete += (s, e) => System.Threading.Interlocked.Increment(ref runs);
+            ClickAndConfirm(() => Field<Button>(My<ucCountdown>("ucCountdown1"), "btnStartNow").PerformClick(), 3000);
+            WaitFor(() => My<Label>("lblOverall").Text.StartsWith("Finished"));
+            System.Threading.Thread.Sleep(1500);
+            Assert.Equal(1, runs);
+            Assert.Equal(100, Get(() => My<ProgressBar>("pbOverall").Value));
+
+            // Left alone, it starts by itself.
+            Run(() => { My<Button>("btnBack").PerformClick(); My<Button>("btnBack").PerformClick(); });
             Run(() => My<DateTimePicker>("dtpStart").Value = DateTime.Now.AddSeconds(3));
             Next();
             Next();
