@@ -122,6 +122,7 @@ namespace ActiveDirectoryTests
             Assert.Equal("\"Name\",\"Type\",\"Description\"", lines[0]);
             Assert.Equal(8, lines.Length);
             Assert.Contains("\"Staff\",\"Global Security Group\",\"\"", lines);
+            System.IO.File.Delete(file);
         }
     }
 }
