@@ -24,6 +24,11 @@ namespace ActiveDirectory
         
         public static bool UseSsl { get; set; }
 
+        /// <summary>
+        /// Users only: computer objects are of class user too.
+        /// </summary>
+        private const string UsersFilter = "(&(objectClass=user)(!(objectClass=computer)))";
+
         #region Helpers
 
         /// <summary>
@@ -548,8 +553,7 @@ namespace ActiveDirectory
                             searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)(objectClass=builtinDomain))";
                             break;
                         case ADObjectCategory.User:
-                            // Computer objects are of class user too.
-                            searcher.Filter = "(&(objectClass=user)(!(objectClass=computer)))";
+                            searcher.Filter = UsersFilter;
                             break;
                         default:
                             searcher.Filter = "(objectClass=" + objectCategory.ToString() + ")";
@@ -685,8 +689,7 @@ namespace ActiveDirectory
                                 searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)(objectClass=builtinDomain))";
                                 break;
                             case ADObjectCategory.User:
-                                searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)" +
-                                                  "(&(objectClass=user)(!(objectClass=computer))))";
+                                searcher.Filter = "(|(objectClass=OrganizationalUnit)(objectClass=Container)" + UsersFilter + ")";
                                 break;
                             default:
                                 // For other categories: the containers, to browse through, or
@@ -950,7 +953,7 @@ namespace ActiveDirectory
                         searcher.Filter = "(objectClass=PrintQueue)";
                         break;
                     case ADObjectCategory.User:
-                        searcher.Filter = "(&(objectClass=user)(!(objectClass=computer)))";
+                        searcher.Filter = UsersFilter;
                         break;
                     default:
                         // An empty filter makes DirectorySearcher fall back to its default, which
