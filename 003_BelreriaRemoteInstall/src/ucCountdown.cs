@@ -29,16 +29,25 @@ namespace Belreria.RemoteInstall
 
         private void btnCancel_Click(object sender, EventArgs e)
         {
-            // The countdown waits for the answer, so the start time cannot pass behind it.
-            tmrCountdown.Stop();
-            if (MessageBox.Show("Are you sure you want to Cancel?", "Really Cancel?", MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes)
+            if (Confirm("Are you sure you want to Cancel?", "Really Cancel?"))
             {
                 OnCountdownCancelled(new EventArgs());
             }
-            else
+        }
+
+        /// <summary>
+        /// The countdown waits for the answer, so the start time cannot pass behind the question;
+        /// it goes on after No.
+        /// </summary>
+        private bool Confirm(string text, string caption)
+        {
+            tmrCountdown.Stop();
+            bool yes = MessageBox.Show(text, caption, MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes;
+            if (!yes)
             {
                 tmrCountdown.Start();
             }
+            return yes;
         }
 
         /// <summary>
@@ -75,14 +84,9 @@ namespace Belreria.RemoteInstall
 
         private void btnStartNow_Click(object sender, EventArgs e)
         {
-            tmrCountdown.Stop();
-            if (MessageBox.Show("Are you sure you want to start the execution right now?", "Really Begin?", MessageBoxButtons.YesNo) == System.Windows.Forms.DialogResult.Yes)
+            if (Confirm("Are you sure you want to start the execution right now?", "Really Begin?"))
             {
                 OnCountdownComplete(new EventArgs());
-            }
-            else
-            {
-                tmrCountdown.Start();
             }
         }
 
