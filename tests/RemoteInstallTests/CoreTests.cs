@@ -29,6 +29,8 @@ namespace RemoteInstallTests
         {
             if (Directory.Exists(Target()))
                 Directory.Delete(Target(), true);
+            if (Directory.Exists("/" + dir))
+                Directory.Delete("/" + dir, true);
         }
 
         private static Project NewProject(IEnumerable<IActionBase> actions, params string[] computers)
@@ -155,16 +157,25 @@ namespace RemoteInstallTests
         }
 
         [Fact]
-        public void TimedOutActionIsStoppedAndFailsItsJob()
+        public void TimedOutActionFailsOnlyItsOwnJob()
         {
-            Project project = NewProject(new IActionBase[] { new ExecuteProgramAction { FileToExecutePath = "sleep", CommandLineArgs = "30" }, new PauseAction { Seconds = 0 } }, "localhost");
-            project.Timeout = new TimeoutOption { IsChecked = true, Timeout = 1500 };
+            // The second host is the folder /<dir>. wait.sh sleeps by host and by call: localhost's
+            // second call runs past the timeout while the other host's, started later, ends within it.
+            string other = "/" + dir + "/C$/" + dir;
+            Directory.CreateDirectory(Target());
+            Directory.CreateDirectory(other);
+            File.WriteAllText(Target("wait.sh"), "#!/bin/sh\n[ \"$1\" = 2 ] && sleep 30\n");
+            File.WriteAllText(other + "/wait.sh", "#!/bin/sh\nsleep 4\n");
+            IActionBase[] actions = new[] { "1", "2" }.Select(call => (IActionBase)new ExecuteProgramAction { FileToExecutePath = @"C:\" + dir + @"\wait.sh", CommandLineArgs = call }).ToArray();
+            Project project = NewProject(actions.Concat(new[] { new PauseAction { Seconds = 0 } }), "localhost", dir);
+            project.Timeout = new TimeoutOption { IsChecked = true, Timeout = 6000 };
             Stopwatch watch = Stopwatch.StartNew();
             project.StartProject();
             Assert.True(watch.Elapsed < TimeSpan.FromSeconds(20));
             Assert.Equal(ProjectJob.StatusType.Failed, Job(project, "localhost").Status);
             Assert.StartsWith("Timed out", Job(project, "localhost").LastError);
             Assert.DoesNotContain("Beginning action Pause", Job(project, "localhost").Log);
+            Assert.Equal(ProjectJob.StatusType.Complete, Job(project, dir).Status);
         }
 
         [Fact]

@@ -111,10 +111,12 @@ namespace Belreria.RemoteInstall.Core
                 try {
 
                     // The timeout is in milliseconds. -1 waits without limit when the timeout
-                    // option is unchecked. An action that runs past it is stopped and fails.
+                    // option is unchecked. An action that runs past it fails this job only. The
+                    // action serves every job, so it is stopped only when KillOnTimeout is set.
                     if (!task.Wait(Timeout.IsChecked ? Timeout.Timeout : -1, ct))
                     {
-                        oa.Action.Cancel();
+                        if (Timeout.KillOnTimeout)
+                            oa.Action.Cancel();
                         task = Task.FromResult(new ActionResult { Result = ActionStatusType.Failed, Message = "Timed out after " + Timeout.Timeout + " ms" });
                     }
 
