@@ -166,8 +166,8 @@ namespace RemoteInstallTests
             Directory.CreateDirectory(other);
             File.WriteAllText(Target("wait.sh"), "#!/bin/sh\n[ \"$1\" = 2 ] && sleep 30\n");
             File.WriteAllText(other + "/wait.sh", "#!/bin/sh\nsleep 4\n");
-            IActionBase[] actions = new[] { "1", "2" }.Select(call => (IActionBase)new ExecuteProgramAction { FileToExecutePath = @"C:\" + dir + @"\wait.sh", CommandLineArgs = call }).ToArray();
-            Project project = NewProject(actions.Concat(new[] { new PauseAction { Seconds = 0 } }), "localhost", dir);
+            string wait = @"C:\" + dir + @"\wait.sh";
+            Project project = NewProject(new IActionBase[] { new ExecuteProgramAction { FileToExecutePath = wait, CommandLineArgs = "1" }, new ExecuteProgramAction { FileToExecutePath = wait, CommandLineArgs = "2" }, new PauseAction { Seconds = 0 } }, "localhost", dir);
             project.Timeout = new TimeoutOption { IsChecked = true, Timeout = 6000 };
             Stopwatch watch = Stopwatch.StartNew();
             project.StartProject();
