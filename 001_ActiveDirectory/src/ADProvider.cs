@@ -63,14 +63,12 @@ namespace ActiveDirectory
 
             try
             {
-                // The refresh goes to a new DirectoryEntry, but the flags are read from the
-                // SearchResult's own property set. The value is therefore only present if the
-                // search itself loaded the attribute, and otherwise the indexer throws and false
-                // is returned.
-                entry.GetDirectoryEntry()
-                    .RefreshCache(new string[] { "msDS-User-Account-Control-Computed" });
+                // The computed attribute is refreshed on the result's DirectoryEntry and read
+                // from that entry, whether or not the search loaded it.
+                DirectoryEntry directoryEntry = entry.GetDirectoryEntry();
+                directoryEntry.RefreshCache(new string[] { "msDS-User-Account-Control-Computed" });
 
-                isLocked = IsAccountLocked((int)entry.Properties["msDS-User-Account-Control-Computed"][0]);
+                isLocked = IsAccountLocked((int)directoryEntry.Properties["msDS-User-Account-Control-Computed"].Value);
             }
             catch (Exception)
             {
@@ -177,12 +175,10 @@ namespace ActiveDirectory
                 // A missing or empty photo, or bytes that do not decode as an image, return null.
                 byte[] photo = (byte[])entry.Properties["thumbnailPhoto"][0];
 
-                // Image.FromStream expects its stream to stay open for the image's lifetime, and
-                // here the image outlives the disposed stream.
-                using (MemoryStream ms = new MemoryStream(photo))
-                {
-                    thumbNailPhoto = Image.FromStream(ms);
-                }
+                // Image.FromStream expects its stream to stay open for the image's lifetime, so
+                // the stream is left to the image.
+                MemoryStream ms = new MemoryStream(photo);
+                thumbNailPhoto = Image.FromStream(ms);
             }
             catch (Exception)
             {
@@ -201,10 +197,8 @@ namespace ActiveDirectory
             {
                 byte[] photo = (byte[])entry.Properties["thumbnailPhoto"][0];
 
-                using (MemoryStream ms = new MemoryStream(photo))
-                {
-                    thumbNailPhoto = Image.FromStream(ms);
-                }
+                MemoryStream ms = new MemoryStream(photo);
+                thumbNailPhoto = Image.FromStream(ms);
             }
             catch (Exception)
             {
@@ -287,10 +281,9 @@ namespace ActiveDirectory
                     {
                         ActiveDs.IADsLargeInteger LargeInt = (ActiveDs.IADsLargeInteger)someObj;
                         System.Int64 lngValue = 0;
-                        // The low part is a signed 32-bit value. When its top bit is set it adds a
-                        // negative amount, so the combined FILETIME can come out lower than the
-                        // true value.
-                        lngValue = ((System.Int64)(LargeInt.HighPart) << 32) + LargeInt.LowPart;
+                        // The low part is a signed 32-bit value that holds the low 32 bits, so it
+                        // is added as unsigned.
+                        lngValue = ((System.Int64)(LargeInt.HighPart) << 32) + (uint)LargeInt.LowPart;
                         System.DateTime myDate = System.DateTime.FromFileTime(lngValue);
                         return myDate.ToShortDateString() + " " + myDate.ToShortTimeString();
                     }
@@ -338,19 +331,18 @@ namespace ActiveDirectory
 
         public static string ConvertBytes(Int64 Bytes)
         {
-            // Integer division runs before formatting, so fractions are dropped: 1,610,612,736
-            // bytes gives 1 and shows as "1.00 GB", not 1.50.
+            // The division keeps fractions: 1,610,612,736 bytes shows as "1.50 GB".
             if (Bytes >= 1073741824)
             {
-                return Strings.Format(Bytes / 1024 / 1024 / 1024, "#0.00") + " GB";
+                return Strings.Format(Bytes / 1024D / 1024 / 1024, "#0.00") + " GB";
             }
             else if (Bytes >= 1048576)
             {
-                return Strings.Format(Bytes / 1024 / 1024, "#0.00") + " MB";
+                return Strings.Format(Bytes / 1024D / 1024, "#0.00") + " MB";
             }
             else if (Bytes >= 1024)
             {
-                return Strings.Format(Bytes / 1024, "#0.00") + " KB";
+                return Strings.Format(Bytes / 1024D, "#0.00") + " KB";
             }
             else if (Bytes > 0 & Bytes < 1024)
             {
@@ -658,6 +650,8 @@ namespace ActiveDirectory
                         }
                     }
                 }
+                results.Dispose();
+                searcher.SearchRoot.Dispose();
             }
 
             return searchResultCollection;
@@ -887,13 +881,12 @@ namespace ActiveDirectory
             // Authenticate if username was provided
             if (!String.IsNullOrEmpty(ADProvider.UserName))
             {
-                // This binds with ReadonlyServer alone, without Secure, unlike
-                // GetDirectoryEntryFromPath.
+                // Secure, as in GetDirectoryEntryFromPath, so the password is not sent in clear.
                 entry = new DirectoryEntry(
                     adPath,
                     ADProvider.UserName,
                     ADProvider.Password,
-                    AuthenticationTypes.ReadonlyServer);
+                    AuthenticationTypes.Secure | AuthenticationTypes.ReadonlyServer);
             }
             else
             {
@@ -991,6 +984,7 @@ namespace ActiveDirectory
                 ADNode tempChildNode = GetADNodeFromSearchResult(child);
                 childNodes.Add(tempChildNode);
             }
+            children.Dispose();
 
             return childNodes;
         }
@@ -1259,47 +1253,13 @@ namespace ActiveDirectory
         {
             int idx = s.IndexOf("\\");
 
-            // Only the backslash form is parsed. If the backslash is at index 0 the code falls
-            // back to '@', but then returns the part before the '@', which is the login. A plain
-            // "user@domain" with no backslash returns empty.
+            // Without a backslash, "user@domain" gives the part after the '@'.
             switch (idx)
             {
                 case 0:
                     // invalid format
-                    idx = s.IndexOf("@");
-
-                    switch (idx)
-                    {
-                        case 0:
-                            // invalid format
-                            return String.Empty;
-                        case -1:
-                            // no delimiter found
-                            return String.Empty;
-                        default:
-                            return s.Substring(0, idx);
-                    }
-                case -1:
-                    // no delimiter found
                     return String.Empty;
-                default:
-                    return s.Substring(0, idx);
-            }
-        }
-
-
-        /// 
-        /// Parse user login from the user name
-        /// 
-        public static string GetLogin(string s)
-        {
-            // This follows the same branches as GetDomain, returning the part after the delimiter.
-            int idx = s.IndexOf("\\");
-
-            switch (idx)
-            {
-                case 0:
-                    // invalid format
+                case -1:
                     idx = s.IndexOf("@");
 
                     switch (idx)
@@ -1313,9 +1273,40 @@ namespace ActiveDirectory
                         default:
                             return s.Substring(idx + 1, s.Length - idx - 1);
                     }
-                case -1:
-                    // no delimiter found
+                default:
+                    return s.Substring(0, idx);
+            }
+        }
+
+
+        /// 
+        /// Parse user login from the user name
+        /// 
+        public static string GetLogin(string s)
+        {
+            // This follows the same branches as GetDomain, returning the login: the part after
+            // the backslash, or the part before the '@'.
+            int idx = s.IndexOf("\\");
+
+            switch (idx)
+            {
+                case 0:
+                    // invalid format
                     return String.Empty;
+                case -1:
+                    idx = s.IndexOf("@");
+
+                    switch (idx)
+                    {
+                        case 0:
+                            // invalid format
+                            return String.Empty;
+                        case -1:
+                            // no delimiter found
+                            return String.Empty;
+                        default:
+                            return s.Substring(0, idx);
+                    }
                 default:
                     return s.Substring(idx + 1, s.Length - idx - 1);
             }
@@ -1415,6 +1406,8 @@ namespace ActiveDirectory
             // The DN is escaped so that parentheses, asterisks or backslashes in a group name
             // cannot change the filter. The memberOf match returns only direct members.
             searcher.Filter = String.Format("(memberOf={0})", EscapeLdapFilterValue(ADProvider.StripLDAP(groupPath)));
+            // Paged, so a group with more members than the server's size limit is read whole.
+            searcher.PageSize = 1000;
             searcher.PropertiesToLoad.Add("name");
             searcher.PropertiesToLoad.Add("objectCategory");
             searcher.PropertiesToLoad.Add("Description");
@@ -1620,6 +1613,9 @@ namespace ActiveDirectory
                     }
                 }
             }
+            results.Dispose();
+            searcher.SearchRoot.Dispose();
+            searcher.Dispose();
 
             return searchResultCollection;
 

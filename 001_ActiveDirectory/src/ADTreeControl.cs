@@ -341,6 +341,12 @@ namespace ActiveDirectory
                     // Lets the next selection of this node try the load again.
                     currentNode.IsEnumerated = false;
                 }
+                catch (Exception ex)
+                {
+                    // A failed load is shown, and the next selection of this node tries it again.
+                    currentNode.IsEnumerated = false;
+                    this.InvokeIfRequired(c => MessageBox.Show("An error occurred enumerating Active Directory items: " + ex.Message));
+                }
                 finally
                 {
                     try
@@ -577,8 +583,8 @@ namespace ActiveDirectory
 
         /// <summary>
         /// IsEnumerated is set before the task starts, so selecting the same node again does not
-        /// start a second load. A cancelled load sets it back to false, so the next selection
-        /// retries.
+        /// start a second load. A cancelled or failed load sets it back to false, so the next
+        /// selection retries.
         /// </summary>
         private void treeView1_AfterSelect(object sender, TreeViewEventArgs e)
         {
@@ -697,7 +703,7 @@ namespace ActiveDirectory
                     EnumerateObjectsForDomain(frmNew.SelectedPath);
                     frmNew.Close();
                 }
-               
+                frmNew.Dispose();
             }
             else
             {
@@ -799,11 +805,18 @@ namespace ActiveDirectory
         {
             Task.Factory.StartNew(() =>
             {
-                int cnt = ADProvider.GetCountOfItemsFromPath(((ADNode)rightClickNode.Tag).ADPath, aDObjectCategory);
-                this.InvokeIfRequired(c =>
+                try
                 {
-                    MessageBox.Show(string.Format("{0:n0} {1}(s) in {2}", cnt, aDObjectCategory.ToString(), locationName));
-                });
+                    int cnt = ADProvider.GetCountOfItemsFromPath(((ADNode)rightClickNode.Tag).ADPath, aDObjectCategory);
+                    this.InvokeIfRequired(c =>
+                    {
+                        MessageBox.Show(string.Format("{0:n0} {1}(s) in {2}", cnt, aDObjectCategory.ToString(), locationName));
+                    });
+                }
+                catch (Exception ex)
+                {
+                    this.InvokeIfRequired(c => MessageBox.Show("An error occurred counting Active Directory items: " + ex.Message));
+                }
             });
         }
 

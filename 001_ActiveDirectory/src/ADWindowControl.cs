@@ -320,7 +320,10 @@ namespace ActiveDirectory
         {
             #region "Global Events"
 
-            // Each keystroke starts its own background filter with a fresh token.
+            // Each keystroke starts its own background filter with a fresh token, and cancels the
+            // one before it.
+            if (filterTokenSource != null)
+                filterTokenSource.Cancel();
             filterTokenSource = new CancellationTokenSource();
             filterToken = this.filterTokenSource.Token;
             filterToken.ThrowIfCancellationRequested();

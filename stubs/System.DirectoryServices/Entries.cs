@@ -179,7 +179,8 @@ namespace System.DirectoryServices
 
         /// <summary>
         /// Evaluates the filter ((objectClass=*) when empty) over the root, its children or its
-        /// subtree; an invalid filter throws ArgumentException as the real searcher does.
+        /// subtree; an invalid filter throws ArgumentException as the real searcher does. Without
+        /// a PageSize the domain answers with one page: its MaxPageSize of 1000 results at most.
         /// </summary>
         public SearchResultCollection FindAll()
         {
@@ -194,7 +195,7 @@ namespace System.DirectoryServices
                 : SearchScope == SearchScope.OneLevel ? data.Children(start) : data.Subtree(start);
             LdapPath path = new LdapPath(root.Path);
             List<SearchResult> results = scope.Where(o => filter.Matches(o))
-                .Take(SizeLimit > 0 ? SizeLimit : int.MaxValue)
+                .Take(Math.Min(SizeLimit > 0 ? SizeLimit : int.MaxValue, PageSize > 0 ? int.MaxValue : 1000))
                 .Select(o => new SearchResult(path.PathOf(o), o, PropertiesToLoad.Cast<string>().ToList(), root)).ToList();
             return new SearchResultCollection(results);
         }

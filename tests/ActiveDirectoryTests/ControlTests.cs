@@ -74,6 +74,34 @@ namespace ActiveDirectoryTests
         }
 
         [Fact]
+        public void AContainerThatFailsToLoadShowsTheErrorAndLoadsWhenSelectedAgain()
+        {
+            ADTreeControl tree = LoadedTree();
+            TreeNode root = Get(() => Tree(tree).Nodes[0]);
+            TreeNode users = Get(() => Node(root, "Users"));
+            // The directory cannot be reached while the container loads.
+            string file = Environment.GetEnvironmentVariable("AD_DIRECTORY_FILE");
+            Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", file + ".missing");
+            Form message;
+            try
+            {
+                Run(() => Tree(tree).SelectedNode = users);
+                message = Dialog<Form>(f => f.GetType().Name == "MessageBoxForm");
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", file);
+            }
+            Assert.Contains("An error occurred enumerating", (string)message.Invoke(new Func<string>(() => Field<string>(message, "msgbox_text"))));
+            message.Invoke(new Action(message.Close));
+
+            Run(() => Tree(tree).SelectedNode = root);
+            Run(() => Tree(tree).SelectedNode = users);
+            WaitFor(() => users.Nodes.Count == 1);
+            Assert.Equal("Admin", Get(() => users.Nodes[0].Text));
+        }
+
+        [Fact]
         public void WindowListsAContainersObjectsWithTheirKindAndTheQuickFilterNarrowsIt()
         {
             // Two containers asked for in quick succession: the window ends with the second's

@@ -1,5 +1,6 @@
 using System;
 using System.DirectoryServices;
+using System.IO;
 using System.Linq;
 using System.Threading;
 using ActiveDirectory;
@@ -53,6 +54,40 @@ namespace ActiveDirectoryTests
             Assert.Equal("Staff", ADProvider.GetUserGroupMembership("LDAP://test.local/CN=Ann,OU=Branch,DC=test,DC=local", CancellationToken.None).Single().Name);
             Assert.Empty(ADProvider.GetUserGroupMembership("LDAP://test.local/CN=Ben,OU=Branch,DC=test,DC=local", CancellationToken.None));
             Assert.Equal("Ann", ADProvider.GetGroupMembership("LDAP://test.local/CN=Staff,OU=Branch,DC=test,DC=local", CancellationToken.None).Single().Name);
+
+            // More members than the domain's page of 1000 are all read.
+            string file = Environment.GetEnvironmentVariable("AD_DIRECTORY_FILE");
+            string large = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".ldif");
+            File.WriteAllText(large, File.ReadAllText(file) + string.Concat(Enumerable.Range(0, 1001).Select(i =>
+                "\ndn: CN=M" + i + ",OU=Branch,DC=test,DC=local\nobjectClass: user\nobjectCategory: CN=Person,CN=Schema,CN=Configuration,DC=test,DC=local\nmemberOf: CN=Staff,OU=Branch,DC=test,DC=local\n")));
+            Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", large);
+            try
+            {
+                Assert.Equal(1002, ADProvider.GetGroupMembership("LDAP://test.local/CN=Staff,OU=Branch,DC=test,DC=local", CancellationToken.None).Count);
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", file);
+                File.Delete(large);
+            }
+        }
+
+        [Fact]
+        public void LockCheckOfASearchResultAsksForTheComputedState()
+        {
+            // The search does not load msDS-User-Account-Control-Computed.
+            SearchResult[] users = ADProvider.GetSearchResultsFromPath(Branch, SearchScope.OneLevel, null, ADObjectCategory.User).Cast<SearchResult>().ToArray();
+            Assert.True(ADProvider.IsAccountLocked(users.Single(r => r.Properties["name"][0].ToString() == "Ben")));
+            Assert.False(ADProvider.IsAccountLocked(users.Single(r => r.Properties["name"][0].ToString() == "Ann")));
+        }
+
+        [Fact]
+        public void UserNamesSplitIntoDomainAndLogin()
+        {
+            Assert.Equal("CORP", ADProvider.GetDomain(@"CORP\ann"));
+            Assert.Equal("ann", ADProvider.GetLogin(@"CORP\ann"));
+            Assert.Equal("test.local", ADProvider.GetDomain("ann@test.local"));
+            Assert.Equal("ann", ADProvider.GetLogin("ann@test.local"));
         }
 
         [Fact]
