@@ -296,9 +296,10 @@ namespace CommonUtils
         /// </summary>
         private void AddStringListToGrid(List<string> lines, bool append = true)
         {
-            UseWaitCursor = true;
             this.InvokeIfRequired(x =>
             {
+                // Set here, on the control's thread: the directory import calls from a worker task.
+                UseWaitCursor = true;
 
                 // An empty list returns before any limit message and leaves the grid unchanged.
                 if (lines.Count < 1)
@@ -467,19 +468,26 @@ namespace CommonUtils
             new Task(() =>
                 {
                     OnImportBeginning();
-                    var lst =
-                        ActiveDirectory.ADProvider.GetObjectsFromPath(path,
-                            includeSubContainers ? SearchScope.Subtree : SearchScope.OneLevel,
-                            default(CancellationToken), null, ActiveDirectory.ADObjectCategory.Computer);
-
-                    var lines = new List<string>();
-
-                    foreach (var item in lst)
+                    try
                     {
-                        lines.Add(item.Name);
-                    }
+                        var lst =
+                            ActiveDirectory.ADProvider.GetObjectsFromPath(path,
+                                includeSubContainers ? SearchScope.Subtree : SearchScope.OneLevel,
+                                default(CancellationToken), null, ActiveDirectory.ADObjectCategory.Computer);
 
-                    AddStringListToGrid(lines);
+                        var lines = new List<string>();
+
+                        foreach (var item in lst)
+                        {
+                            lines.Add(item.Name);
+                        }
+
+                        AddStringListToGrid(lines);
+                    }
+                    catch (Exception ex)
+                    {
+                        this.InvokeIfRequired(x => MessageBox.Show("An error occurred while attempting to import from the directory. The error was: " + ex.Message));
+                    }
 
                     OnImportComplete();
 

@@ -118,6 +118,37 @@ namespace CommonUtilsTests
         }
 
         [Fact]
+        public void ImportFromADirectoryThatCannotBeReachedShowsTheErrorAndEnds()
+        {
+            ucTargetSystems targets = Hosted<ucTargetSystems>();
+            bool completed = false;
+            targets.ImportComplete += (s, e) => completed = true;
+            Post(() => Field<Button>(targets, "btnADImport").PerformClick());
+            OUSelector selector = Dialog<OUSelector>();
+            TreeView tree = Field<TreeView>(Field<ADTreeControl>(selector, "adTreeControl1"), "treeView1");
+            WaitFor(() => tree.Nodes.Count == 1 && tree.Nodes[0].Nodes.Count == 2);
+            TreeNode branch = Get(() => tree.Nodes[0].Nodes.Cast<TreeNode>().Single(n => n.Text == "Branch"));
+            selector.Invoke(new Action(() => tree.SelectedNode = branch));
+            WaitFor(() => branch.Nodes.Count == 1);
+            // The directory cannot be reached once the container is chosen.
+            string file = Environment.GetEnvironmentVariable("AD_DIRECTORY_FILE");
+            Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", file + ".missing");
+            try
+            {
+                selector.Invoke(new Action(() => Field<Button>(selector, "btnOK").PerformClick()));
+                Form message = Dialog<Form>(f => f.GetType().Name == "MessageBoxForm");
+                Assert.Contains("import from the directory", (string)message.Invoke(new Func<string>(() => Field<string>(message, "msgbox_text"))));
+                message.Invoke(new Action(message.Close));
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("AD_DIRECTORY_FILE", file);
+            }
+            WaitFor(() => completed && !targets.UseWaitCursor);
+            Assert.Empty(Entries(targets));
+        }
+
+        [Fact]
         public void SortOrdersTheListBothWays()
         {
             ucTargetSystems targets = WithEntries("b", "c", "a");
