@@ -359,7 +359,14 @@ namespace Belreria.RemoteInstall
             }
 
             // Save
-            mruDocument.Save(Path.Combine(savePath, MRUCommandLineOptionsFileName));
+            try
+            {
+                mruDocument.Save(Path.Combine(savePath, MRUCommandLineOptionsFileName));
+            }
+            catch (Exception ex)
+            {
+                MessageBox.Show("An error occurred while attempting to save the recent options: " + ex.Message);
+            }
 
         }
 
@@ -494,11 +501,11 @@ namespace Belreria.RemoteInstall
                     }
                 }
 
-                // The extension compare is case-sensitive, so ".MSI" or ".VBS" fall to the default
-                // branch and get no prefix. For example, "C:\My Files\a.msi" with "/qn" and no
-                // copy gives msiexec.exe /i "C:\My Files\a.msi" /qn. The options are appended
-                // untrimmed, and with no options a trailing space remains.
-                switch (Path.GetExtension(txtInstallFile.Text.Trim()))
+                // The extension compare ignores case, so ".MSI" gets msiexec too. For example,
+                // "C:\My Files\a.msi" with "/qn" and no copy gives msiexec.exe /i
+                // "C:\My Files\a.msi" /qn. The options are appended untrimmed, and with no
+                // options a trailing space remains.
+                switch (Path.GetExtension(txtInstallFile.Text.Trim()).ToLowerInvariant())
                 {
                     case ".vbs":
                         prefix = "cscript.exe " + installFile + " " + txtCommandLineOptions.Text;

@@ -5,7 +5,8 @@
 // Win32_Process Create runs the command line on this machine with its drive paths mapped to the
 // target's folders, and Win32_OperatingSystem Win32Shutdown records its request in
 // /HOST/Win32Shutdown.log instead of shutting anything down. A host with no folder cannot be
-// reached, as a computer that is not on the network.
+// reached, as a computer that is not on the network; a connection to this computer refuses a
+// user name, as WMI does.
 using System.Collections;
 using System.Collections.Generic;
 using System.Diagnostics;
@@ -68,6 +69,11 @@ namespace System.Management
             if (Host.Length == 0 || !Directory.Exists(Root))
             {
                 throw new COMException("The RPC server is unavailable. (Exception from HRESULT: 0x800706BA)", unchecked((int)0x800706BA));
+            }
+            // WMI refuses a user name on a connection to this computer.
+            if (!string.IsNullOrEmpty(Options.Username) && (Host == "." || Host == "127.0.0.1" || Host.Equals("localhost", StringComparison.OrdinalIgnoreCase) || Host.Equals(Environment.MachineName, StringComparison.OrdinalIgnoreCase)))
+            {
+                throw new ManagementException("User credentials cannot be used for local connections");
             }
             IsConnected = true;
         }

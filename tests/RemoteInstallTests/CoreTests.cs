@@ -107,6 +107,44 @@ namespace RemoteInstallTests
         }
 
         [Fact]
+        public void FileCopyLeavesWhatItMayNotWriteAndFailsWithAFailedFile()
+        {
+            string source = Path.Combine(Path.GetTempPath(), dir);
+            Directory.CreateDirectory(source);
+            File.WriteAllText(Path.Combine(source, "a.txt"), "new content");
+            File.WriteAllText(Path.Combine(source, "b.txt"), "new content");
+            Directory.CreateDirectory(Target());
+            File.WriteAllText(Target("a.txt"), "old");
+
+            // The source is locked at the first attempt: the retry keeps the file it may not overwrite.
+            MyFileCopy copy = new MyFileCopy(source, Target(), "a.txt") { RetryWaitSeconds = 0 };
+            FileStream locked = new FileStream(Path.Combine(source, "a.txt"), FileMode.Open, FileAccess.Read, FileShare.None);
+            copy.AttemptRetry += (s, attempt, left, error) => locked.Dispose();
+            copy.BeginCopy();
+            Assert.Equal(MyFileCopy.CopyStatusType.Complete, copy.CopyStatus);
+            Assert.Equal("old", File.ReadAllText(Target("a.txt")));
+
+            // A stop while one file is copied leaves the next file as it was.
+            File.WriteAllText(Target("b.txt"), "old");
+            copy = new MyFileCopy(source, Target(), "*.txt", false, true);
+            copy.PercentChanged += (s, percent, bytes, left, speed, total) => s.StopCopy();
+            copy.BeginCopy();
+            Assert.Equal(MyFileCopy.CopyStatusType.Interrupted, copy.CopyStatus);
+            Assert.Equal(new[] { "new content", "old" }, new[] { "a.txt", "b.txt" }.Select(f => File.ReadAllText(Target(f))).OrderBy(t => t).ToArray());
+
+            // A file that cannot be written fails the copy, though the next one is copied.
+            copy = new MyFileCopy(source, Target("sub"), "*.txt", false, true) { RetryAttempts = 0 };
+            copy.StatusChanged += (s, status) =>
+            {
+                if (status == MyFileCopy.CopyStatusType.InProgress && s.CurrentFileNumber == 1)
+                    Directory.CreateDirectory(Path.Combine(Target("sub"), s.CurrentFile));
+            };
+            copy.BeginCopy();
+            Assert.Equal(MyFileCopy.CopyStatusType.Failed, copy.CopyStatus);
+            Assert.Single(Directory.GetFiles(Target("sub")));
+        }
+
+        [Fact]
         public void DeleteFilesRemovesMatchingFilesAndTheFolderWhenAsked()
         {
             Directory.CreateDirectory(Target("sub"));

@@ -156,6 +156,14 @@ namespace RemoteInstallTests
             Next();
             Assert.Equal(@"msiexec.exe /i C:\pkg\app.msi /qn", Get(() => Field<Label>(My<ucReviewSingle>("ucReviewSingle1"), "lblInstallCommand").Text));
             Assert.Equal(@"Execute Program: msiexec.exe /i C:\pkg\app.msi /qn", Get(() => My<Project>("project").Tasks.Actions.Single().Action.ToString()));
+
+            // A script named in capitals runs through cscript.
+            Run(() => { My<Button>("btnBack").PerformClick(); My<Button>("btnBack").PerformClick(); });
+            Run(() => My<ucSingleFile>("ucSingleFile1").InstallFilePath = @"C:\pkg\SETUP.VBS");
+            Next();
+            Next();
+            Assert.Equal(@"cscript.exe C:\pkg\SETUP.VBS /qn", Get(() => Field<Label>(My<ucReviewSingle>("ucReviewSingle1"), "lblInstallCommand").Text));
+            Assert.Equal(@"Execute Program: cscript.exe C:\pkg\SETUP.VBS /qn", Get(() => My<Project>("project").Tasks.Actions.Single().Action.ToString()));
         }
 
         [Fact]

@@ -144,9 +144,9 @@ namespace Belreria.RemoteInstall.Core
         {
             ManagementScope scope;
             ConnectionOptions options = new ConnectionOptions(); 
-            // Both Equals checks can never be false together, so this branch is always taken and
-            // null is never returned.
-            if (!computer.NameOrIP.Equals("localhost") || !computer.NameOrIP.Equals("127.0.0.1"))
+            // A remote computer gets the connection options; the local one connects with none,
+            // because WMI refuses credentials on a local connection.
+            if (!computer.NameOrIP.Equals("localhost") && !computer.NameOrIP.Equals("127.0.0.1"))
             {
                 // Credentials are sent whenever logged-on use is off or any user name or password
                 // is given; otherwise the current user's identity is used.
@@ -160,10 +160,6 @@ namespace Belreria.RemoteInstall.Core
                 // Connection attempts give up after 10 seconds.
                 options.Timeout = new TimeSpan(0, 0, 0, 10);
                 options.EnablePrivileges = true;
-            }
-            else
-            {
-                return null;
             }
             // Connects to the root\cimv2 namespace on the named machine, for example
             // \\PC01\root\cimv2.

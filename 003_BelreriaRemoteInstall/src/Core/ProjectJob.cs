@@ -136,6 +136,7 @@ namespace Belreria.RemoteInstall.Core
 
                     this.ProjectRunner.ReportProgress(new ProgressReport() { ReportType = ProgressReport.ProgressReportType.JobValue, Job = this, Message = "Job Cancelled", Status = ActionStatusType.Cancelled, Value = "" });
                     UnSubscribeMyActions();
+                    EndTime = DateTime.Now;
                     return result;
 
                 }
@@ -216,7 +217,7 @@ namespace Belreria.RemoteInstall.Core
             if (CompletedActions.Contains<object>(sender))
                 return;
 
-            AddToLog(e.ProgressReport.Action.Name + " reports: " + e.ProgressReport.Message + ", value1: " + e.ProgressReport.Value.ToString() + ", value2: " + e.ProgressReport.Value.ToString()); 
+            AddToLog(e.ProgressReport.Action.Name + " reports: " + e.ProgressReport.Message + ", value1: " + e.ProgressReport.Value.ToString() + ", value2: " + e.ProgressReport.Value2); 
  
 
             e.ProgressReport.Job = this;

@@ -129,10 +129,13 @@ namespace Belreria.RemoteInstall.Core.Actions
             fileCopy.RetryAttempts = 5;
 
             //add subscription so that we can Cancel/Pause/Resume/GetStatus/Etc
-            MyFileCopies.Add(fileCopy);
+            // Jobs on other threads share both lists, so each use holds the list's lock.
+            lock (MyFileCopies)
+                MyFileCopies.Add(fileCopy);
             // The job link is recorded before the handlers are attached, so the first
             // PercentChanged can already find its job.
-            this.JobsFileCopies.Add(new JobToFileCopy { FileCopyUniqueId = fileCopy.UniqueId, Job = job });
+            lock (JobsFileCopies)
+                this.JobsFileCopies.Add(new JobToFileCopy { FileCopyUniqueId = fileCopy.UniqueId, Job = job });
 
             // Handlers are attached before BeginCopy so that no early event is missed.
             fileCopy.PercentChanged += new MyFileCopy.PercentChangedEventHandler(fileCopy_PercentChanged);
@@ -173,7 +176,8 @@ namespace Belreria.RemoteInstall.Core.Actions
 
             // Removing the copy keeps later Cancel, Pause and Resume calls away from a finished
             // copy.
-            MyFileCopies.Remove(fileCopy);
+            lock (MyFileCopies)
+                MyFileCopies.Remove(fileCopy);
 
             // The StatusChanged or CopyComplete handlers may already have detached these handlers.
             UnSubscribe(fileCopy);
@@ -191,7 +195,8 @@ namespace Belreria.RemoteInstall.Core.Actions
             where item.FileCopyUniqueId.Equals(fileCopy.UniqueId)
             select item.Job;
 
-            return jobs.FirstOrDefault();
+            lock (JobsFileCopies)
+                return jobs.FirstOrDefault();
         }
 
         private String TranslateToRemote(String destinationPath, String computerNameOrIP)
@@ -271,6 +276,7 @@ namespace Belreria.RemoteInstall.Core.Actions
         public override void Cancel()
         {
             //stop all subscribed file copies
+            lock (MyFileCopies)
             foreach (MyFileCopy Mc in MyFileCopies)
             {
                 try
@@ -289,6 +295,7 @@ namespace Belreria.RemoteInstall.Core.Actions
         /// </summary>
         public override void  Pause()
         {
+            lock (MyFileCopies)
             foreach (MyFileCopy Mc in MyFileCopies)
             {
                 try 
@@ -306,6 +313,7 @@ namespace Belreria.RemoteInstall.Core.Actions
       /// </summary>
       public override void  Resume()
         {
+            lock (MyFileCopies)
             foreach (MyFileCopy Mc in MyFileCopies)
             {
                 try

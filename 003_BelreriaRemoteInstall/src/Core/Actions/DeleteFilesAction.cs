@@ -87,7 +87,7 @@ namespace Belreria.RemoteInstall.Core.Actions
 
             bool shareMapped = false;
             // A null credentials set skips the share connection here, but GetWMIScope reads the
-            // credentials and fails on null.
+            // credentials of a remote computer and fails on null.
             if (credentials != null)
             {
                 if (!credentials.UseLoggedOn)
@@ -264,6 +264,8 @@ namespace Belreria.RemoteInstall.Core.Actions
         private int DeleteSubFolders(string directory, ManagementScope scope)
         {
             int result = 0;
+            // Doubles backslashes for the WQL object path, as DeleteADirectory does.
+            directory = directory.Replace(@"\", @"\\");
             try
             {
                 // Lists the direct subfolders of the given folder; each is then deleted with its

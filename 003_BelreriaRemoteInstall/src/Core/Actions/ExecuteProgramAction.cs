@@ -74,7 +74,7 @@ namespace Belreria.RemoteInstall.Core.Actions
             get
             {
                 string file = FileToExecutePath.Contains(" ") ? "\"" + FileToExecutePath + "\"" : FileToExecutePath;
-                switch (Path.GetExtension(FileToExecutePath))
+                switch (Path.GetExtension(FileToExecutePath).ToLowerInvariant())
                 {
                     case ".vbs":
                         return "cscript.exe " + file + " " + CommandLineArgs;

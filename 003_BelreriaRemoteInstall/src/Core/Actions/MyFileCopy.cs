@@ -464,6 +464,7 @@ namespace Belreria.RemoteInstall.Core.Actions {
         #region Copy Process
         private void StartCopy() {
             _StartTime = DateTime.Now;
+            _HasStopped = false;
             // The status is reset to None first, so a second run on the same instance reports a
             // StatusChanged again when it becomes InProgress.
             SetCopyStatus(CopyStatusType.None);
@@ -548,8 +549,13 @@ namespace Belreria.RemoteInstall.Core.Actions {
             Int32 fileCounter = 0;
             Int32 retryAttempts;
             Boolean mustResume;
+            Boolean anyFailed = false;
             Int32 attempt;
             foreach (string f in Files) {
+                if (_IsStopped) {
+                    //user stopped the copy. No further file is opened
+                    break;
+                }
 
                 fileCounter++;
                 //Reset so this file will report properly
@@ -587,9 +593,9 @@ namespace Belreria.RemoteInstall.Core.Actions {
                         // FileShare.ReadWrite lets the source be read even while another process
                         // has it open for writing.
                         inputStream = new FileStream(Path.Combine(_Source, f), FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
-                        // mustResume is true only after a failed attempt. A retry then reopens the
-                        // existing partial file without truncating it, and the overwrite check is
-                        // skipped because that file was created by this copy.
+                        // mustResume is true only after a failed attempt that had opened the
+                        // destination. A retry then reopens that partial file without truncating
+                        // it, and the overwrite check is skipped because this copy created it.
                         if (_Resumable && mustResume) {
                             if (File.Exists(Path.Combine(_Destination, f))) {
                                 _WasResumed = true;
@@ -657,21 +663,20 @@ namespace Belreria.RemoteInstall.Core.Actions {
                                 buffer = new Byte[(inputStream.Length - outputStream.Length)];
                             }
 
-                            // The return value of Read is not used. The full buffer length is
-                            // always written and counted, so progress tracks the buffer size
-                            // rather than the bytes actually read.
-                            inputStream.Read(buffer, 0, buffer.Length);
-                            outputStream.Write(buffer, 0, buffer.Length);
+                            // Only the bytes that Read returned are written and counted.
+                            int read = inputStream.Read(buffer, 0, buffer.Length);
+                            outputStream.Write(buffer, 0, read);
 
                             //Update the progress as required
                             _BytesSoFar = outputStream.Length;
-                            _BytesSinceStart += buffer.Length;
+                            _BytesSinceStart += read;
                             var percent = (int)Math.Round((double)outputStream.Length / (double)inputStream.Length * 100);
                             // The event fires only when the rounded percent rises. This limits
                             // progress reporting to about 101 events per file, whatever the chunk
                             // count.
                             if (percent > previousPercent) {
                                 previousPercent = percent;
+                                _PercentComplete = percent;
                                 if (percent != 100) {
                                     try {
                                         // This counts whole seconds since this attempt began.
@@ -793,9 +798,8 @@ namespace Belreria.RemoteInstall.Core.Actions {
                         }
 
                         WriteLogLine("Ending transfer of '" + Path.Combine(_Source, f) + "'");
-                        // A normal or stopped transfer leaves the retry loop here. Leaving the
-                        // loop on a stop lets the outer loop reach the next file, where the stop
-                        // flag ends the inner loop at once.
+                        // A normal or stopped transfer leaves the retry loop here. On a stop the
+                        // outer loop then ends before it opens the next file.
                         break;
                     } catch (Exception ex) {
                         // The streams are closed before waiting, so the destination file is not
@@ -838,14 +842,17 @@ namespace Belreria.RemoteInstall.Core.Actions {
                                 //user stopped the copy. Bail entirely
                                 break;
                             }
-                            mustResume = true;
+                            // An attempt that failed before opening the destination starts afresh,
+                            // with the overwrite check.
+                            mustResume = outputStream != null;
                             continue;
                         }
                         WriteLogLine("Error: Unable to copy file after retries. Exiting with failure status.");
                         // After the retries are used up, the status becomes Failed and the loop
-                        // moves on to the next file. The final block keeps Failed and reports no
-                        // completion.
+                        // moves on to the next file. The final block sets Failed again, whatever
+                        // the later files did, and reports no completion.
                         SetCopyStatus(CopyStatusType.Failed);
+                        anyFailed = true;
                         break;
                     }
                 }
@@ -878,6 +885,9 @@ namespace Belreria.RemoteInstall.Core.Actions {
                 inputStream.Dispose();
                 inputStream = null;
             } catch {
+            }
+            if (anyFailed) {
+                SetCopyStatus(CopyStatusType.Failed);
             }
             // Failed takes priority over a stop. The stop flag is cleared here so the same
             // instance can run another copy.

@@ -161,6 +161,7 @@ namespace Belreria.RemoteInstall.Core.Actions
 				}));
 			}
 
+			ping.Dispose();
 			return result;
 		}
 

@@ -159,6 +159,7 @@ namespace Belreria.RemoteInstall.Core.Actions
                      JobActionProgress = "Wait time Exceeded"
                  }));
              }
+            ping.Dispose();
             return result;
         }
 
