@@ -85,8 +85,8 @@ Public Class AeroWaitSpinner
 
     Private Sub tmr_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tmr.Elapsed
         ' cnt is 1-based and selects image cnt - 1; it goes back to 1 when it reaches the frame
-        ' count of the current size.
-        If cnt = _numberOfFrames Then cnt = 1
+        ' count of the current size, or is past it after a change to a size with fewer frames.
+        If cnt >= _numberOfFrames Then cnt = 1
         Select Case _spinnerSize
             Case SpinnerSizeType.Medium
                 Me.InvokeControl(Me, Sub(x) x.BackgroundImage = imgMedium.Images(cnt - 1))

@@ -73,7 +73,7 @@ Public Class CountDown2Buttons
 
         ' With Seconds = 5 the label shows 5 at start, then 4, 3, 2, 1 on each tick; the fifth
         ' tick hides the panel.
-        If cnt = 0 Then
+        If cnt <= 0 Then
             StopCountDown()
         Else
             InvokeControl(lblCountDown, Sub(x) x.Text = "Continue in " & cnt & IIf(cnt <= 1, " sec...", " secs..."))
