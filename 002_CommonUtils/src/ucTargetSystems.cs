@@ -396,8 +396,8 @@ namespace CommonUtils
                 IsAddingRows = false;
                 CountRows();
                 grdTargetSystems.ResumeLayout();
+                UseWaitCursor = false;
             });
-            UseWaitCursor = false;
         }
 
         /// <summary>
