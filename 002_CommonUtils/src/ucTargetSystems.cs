@@ -384,14 +384,10 @@ namespace CommonUtils
                     }
 
                     // Kept lines are trimmed. This also strips the '\r' left behind when pasted
-                    // text is split on '\n'.
-                    if (!string.IsNullOrEmpty(line.Trim()))
-                    {
-                        // In append mode iRow starts at 0, so new lines go to the top of the grid.
-                        // Incrementing iRow keeps them in their given order.
-                        grdTargetSystems.Rows.Insert(iRow, line.Trim());
-                        iRow++;
-                    }
+                    // text is split on '\n'. In append mode iRow starts at 0, so new lines go to
+                    // the top of the grid. Incrementing iRow keeps them in their given order.
+                    grdTargetSystems.Rows.Insert(iRow, line.Trim());
+                    iRow++;
                 }
                 IsAddingRows = false;
                 CountRows();
