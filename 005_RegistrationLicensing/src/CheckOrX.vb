@@ -12,7 +12,7 @@ Public Class CheckOrX
     ''' <summary>
     ''' None leaves the background empty until an icon is chosen.
     ''' </summary>
-    Private _DiplayedIcon As CheckOrXType = CheckOrXType.None
+    Private _displayedIcon As CheckOrXType = CheckOrXType.None
 
     '' <summary>
     '' Specifies the Icon to display
@@ -20,10 +20,10 @@ Public Class CheckOrX
     <Description("Specifies the Icon to display"), Category("Design")> _
     Public Property DisplayedIcon() As CheckOrXType
         Get
-            Return _DiplayedIcon
+            Return _displayedIcon
         End Get
         Set(ByVal value As CheckOrXType)
-            _DiplayedIcon = value
+            _displayedIcon = value
             Select Case value
                 Case CheckOrXType.Check
                     ' With no custom image, the first image-list entry is stored as the check
