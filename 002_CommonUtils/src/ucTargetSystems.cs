@@ -344,16 +344,6 @@ namespace CommonUtils
                     }
                 }
 
-                // Determine column.
-                int iCol;
-                try
-                {
-                    iCol = grdTargetSystems.CurrentCell.ColumnIndex;
-                }
-                catch (Exception)
-                {
-                }
-
                 // Set before the loop so the RowsAdded handler skips CountRows for each inserted
                 // row. Every exit from the loop goes on below, which clears it again, counts once
                 // and resumes the layout.
@@ -604,7 +594,7 @@ namespace CommonUtils
             var handler = ImportBeginning;
             // The constructor always subscribes a handler, so this check passes for every
             // instance.
-            if (handler != null) ImportBeginning(this, new EventArgs());
+            if (handler != null) handler(this, new EventArgs());
         }
 
         /// <summary>
@@ -613,7 +603,7 @@ namespace CommonUtils
         public void OnImportComplete()
         {
             var handler = ImportComplete;
-            if (handler != null) ImportComplete(this, new EventArgs());
+            if (handler != null) handler(this, new EventArgs());
         }
         #endregion
     }
