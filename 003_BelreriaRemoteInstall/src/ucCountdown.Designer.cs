@@ -7,75 +7,16 @@ namespace Belreria.RemoteInstall
 {
     partial class ucCountdown
     {
-        [NonSerialized()]
-        private EventHandler<EventArgs> CountdownCancelledEvent;
-        [NonSerialized()]
-        private EventHandler<EventArgs> CountdownCompleteEvent;
         /// <summary> 
         /// Required designer variable.
         /// </summary>
         private System.ComponentModel.IContainer components = null;
 
-        public event EventHandler<EventArgs> CountdownCancelled
-        {
-            add
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.CountdownCancelledEvent;
+        [field: NonSerialized()]
+        public event EventHandler<EventArgs> CountdownCancelled;
 
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Combine(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref this.CountdownCancelledEvent, a, oldEvent);
-                } while(curEvent != oldEvent);
-            }
-            remove
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.CountdownCancelledEvent;
-                
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Remove(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref CountdownCancelledEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-        }
-
-        public event EventHandler<EventArgs> CountdownComplete
-        {
-            add
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.CountdownCompleteEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Combine(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref this.CountdownCompleteEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-            remove
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.CountdownCompleteEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Remove(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref CountdownCompleteEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-
-            }
-        }
+        [field: NonSerialized()]
+        public event EventHandler<EventArgs> CountdownComplete;
 
         private DateTime startTime;
 

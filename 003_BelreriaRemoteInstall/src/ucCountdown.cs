@@ -59,7 +59,7 @@ namespace Belreria.RemoteInstall
 
             // The handler is copied to a local, so a remove on another thread cannot null it
             // between the check and the call.
-            EventHandler<EventArgs> handler = this.CountdownCancelledEvent;
+            EventHandler<EventArgs> handler = this.CountdownCancelled;
 
             if (handler != null)
             {
@@ -74,7 +74,7 @@ namespace Belreria.RemoteInstall
         {
             tmrCountdown.Stop();
 
-            EventHandler<EventArgs> handler = this.CountdownCompleteEvent;
+            EventHandler<EventArgs> handler = this.CountdownComplete;
 
             if (handler != null)
             {

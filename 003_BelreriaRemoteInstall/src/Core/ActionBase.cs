@@ -33,37 +33,8 @@ namespace Belreria.RemoteInstall.Core
         /// Not serialized, so subscribers are never stored with the action and a deserialized
         /// action starts with no handlers.
         /// </summary>
-        [NonSerialized]
-        private EventHandler<ProgressReportEventArgs> progressReport;
-        public event EventHandler<ProgressReportEventArgs> ReportProgress
-        {
-            add
-            {
-                EventHandler<ProgressReportEventArgs> handler = progressReport;
-                EventHandler<ProgressReportEventArgs> next;
-                // Lock-free add: retries until no other thread changed the handler list between
-                // reading and writing it.
-                do
-                {
-                    next = handler;
-                    EventHandler<ProgressReportEventArgs> comparedTo = (EventHandler<ProgressReportEventArgs>)Delegate.Combine(next, value);
-                    handler = System.Threading.Interlocked.CompareExchange(ref progressReport, comparedTo, next);
-                } while (handler != next);
-            }
-            remove
-            {
-                EventHandler<ProgressReportEventArgs> handler = progressReport;
-                EventHandler<ProgressReportEventArgs> next;
-                // Same retry loop as add, so a concurrent add and remove cannot lose either
-                // change.
-                do
-                {
-                    next = handler;
-                    EventHandler<ProgressReportEventArgs> comparedTo = (EventHandler<ProgressReportEventArgs>)Delegate.Remove(next, value);
-                    handler = System.Threading.Interlocked.CompareExchange(ref progressReport, comparedTo, next);
-                } while (handler != next);
-            }
-        }
+        [field: NonSerialized]
+        public event EventHandler<ProgressReportEventArgs> ReportProgress;
 
 
         public virtual bool HasEditor
@@ -82,7 +53,7 @@ namespace Belreria.RemoteInstall.Core
         {
             // Reads the field once into a local so a handler removed by another thread between the
             // null check and the call cannot cause a null call.
-            EventHandler<ProgressReportEventArgs> handler = progressReport;
+            EventHandler<ProgressReportEventArgs> handler = ReportProgress;
             if (handler != null)
                 handler(this, e);
         }
@@ -98,7 +69,7 @@ namespace Belreria.RemoteInstall.Core
                 Console.WriteLine("Subscribing " + job.Computer.NameOrIP);
                 // Skips a handler that is already subscribed, so the same job does not get each
                 // report twice.
-                if (progressReport == null || (!progressReport.GetInvocationList().Contains(value)))
+                if (ReportProgress == null || (!ReportProgress.GetInvocationList().Contains(value)))
                 {
                     ReportProgress += value;
                 }

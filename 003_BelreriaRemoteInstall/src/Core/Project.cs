@@ -24,12 +24,12 @@ namespace Belreria.RemoteInstall.Core
         /// The event fields are not serialized, so subscribers such as forms are not saved with the
         /// project.
         /// </summary>
-        [NonSerialized()]
-        private EventHandler<EventArgs> ProjectCompleteEvent;
-        [NonSerialized()]
-        private EventHandler<EventArgs> ProjectCancelledEvent;
-        [NonSerialized()]
-        private EventHandler<ProjectProgressEventArgs> ProjectProgressChangedEvent;
+        [field: NonSerialized()]
+        public event EventHandler<EventArgs> ProjectComplete;
+        [field: NonSerialized()]
+        public event EventHandler<EventArgs> ProjectCancelled;
+        [field: NonSerialized()]
+        public event EventHandler<ProjectProgressEventArgs> ProjectProgressChanged;
 
         public List<Computer> Computers { get; set; }
         public CredentialsSet Credentials { get; set; }
@@ -41,105 +41,6 @@ namespace Belreria.RemoteInstall.Core
         public ProjectStatusType Status { get; set; }
 
         public ProjectRunner ProjectRunner { get; private set; }
-
-        /// <summary>
-        /// A lock-free add. Delegates are immutable, so Combine builds a new one. CompareExchange
-        /// stores it only if no other thread changed the field meanwhile; otherwise the loop
-        /// retries.
-        /// </summary>
-        public event EventHandler<EventArgs> ProjectComplete
-        {
-            add
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.ProjectCompleteEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Combine(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref this.ProjectCompleteEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-            remove
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.ProjectCompleteEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Remove(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref ProjectCompleteEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-
-            }
-        }
-
-        public event EventHandler<EventArgs> ProjectCancelled
-        {
-            add
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.ProjectCancelledEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Combine(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref this.ProjectCancelledEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-            remove
-            {
-                EventHandler<EventArgs> oldEvent;
-                EventHandler<EventArgs> a;
-                EventHandler<EventArgs> curEvent = this.ProjectCancelledEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<EventArgs>)Delegate.Remove(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange<EventHandler<EventArgs>>(ref ProjectCancelledEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-
-            }
-        }
-
-        public event EventHandler<ProjectProgressEventArgs> ProjectProgressChanged
-        {
-            add
-            {
-                EventHandler<ProjectProgressEventArgs> oldEvent;
-                EventHandler<ProjectProgressEventArgs> a;
-                EventHandler<ProjectProgressEventArgs> curEvent = this.ProjectProgressChangedEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<ProjectProgressEventArgs>)Delegate.Combine(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange(
-                                        ref this.ProjectProgressChangedEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-            remove
-            {
-                EventHandler<ProjectProgressEventArgs> oldEvent;
-                EventHandler<ProjectProgressEventArgs> a;
-                EventHandler<ProjectProgressEventArgs> curEvent = this.ProjectProgressChangedEvent;
-
-                do
-                {
-                    oldEvent = curEvent;
-                    a = (EventHandler<ProjectProgressEventArgs>)Delegate.Remove(oldEvent, value);
-                    curEvent = System.Threading.Interlocked.CompareExchange(
-                                        ref this.ProjectProgressChangedEvent, a, oldEvent);
-                } while (curEvent != oldEvent);
-            }
-        }
 
         /// <summary>
         /// Created on first use, so the queue is never returned as null, whichever way the project
@@ -222,7 +123,7 @@ namespace Belreria.RemoteInstall.Core
         {
             // The handler is copied to a local, so a remove on another thread cannot null it
             // between the check and the call.
-            EventHandler<EventArgs> handler = this.ProjectCancelledEvent;
+            EventHandler<EventArgs> handler = this.ProjectCancelled;
 
             if (handler != null)
             {
@@ -232,7 +133,7 @@ namespace Belreria.RemoteInstall.Core
 
         public void OnProjectComplete()
         {
-            EventHandler<EventArgs> handler = this.ProjectCompleteEvent;
+            EventHandler<EventArgs> handler = this.ProjectComplete;
 
             if (handler != null)
             {
@@ -243,7 +144,7 @@ namespace Belreria.RemoteInstall.Core
 
         public void OnProjectProgressChanged(ProjectProgressEventArgs e)
         {
-            EventHandler<ProjectProgressEventArgs> handler = this.ProjectProgressChangedEvent;
+            EventHandler<ProjectProgressEventArgs> handler = this.ProjectProgressChanged;
 
             if (handler != null)
             {

@@ -9,14 +9,14 @@ using Belreria.RemoteInstall.Core.Actions;
 namespace Belreria.RemoteInstall.Core
 {
     /// <summary>
-    /// Carries a job to event handlers. The job is held in the property named e.
+    /// Carries a job to event handlers.
     /// </summary>
     public class ProjectJobEventArgs  : EventArgs
     {
-        public ProjectJob e { get; set; }
+        public ProjectJob Job { get; set; }
         public ProjectJobEventArgs(ProjectJob projectJob)
         {
-            e = projectJob;
+            Job = projectJob;
         }
     }
 

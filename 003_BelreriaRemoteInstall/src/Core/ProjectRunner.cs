@@ -26,8 +26,8 @@ namespace Belreria.RemoteInstall.Core
         [NonSerialized()]
         public CancellationToken ct;
 
-		[NonSerialized()]
-		private EventHandler<ProgressReportEventArgs> _JobReportedProgress;
+		[field: NonSerialized()]
+		public event EventHandler<ProgressReportEventArgs> JobReportedProgress;
 
 		public List<ProjectJob> Jobs = new List<ProjectJob>();
 
@@ -84,47 +84,11 @@ namespace Belreria.RemoteInstall.Core
 			this.OnJobReportedProgress(new ProgressReportEventArgs(progressReport));
 		}
 
-		public event EventHandler<ProgressReportEventArgs> JobReportedProgress
-		{
-			// The compare-exchange loop retries until no other thread has changed the handler
-			// field in between. This lets threads subscribe without a lock.
-			add
-			{
-				EventHandler<ProgressReportEventArgs> newHandler = this._JobReportedProgress;
-				EventHandler<ProgressReportEventArgs> compareHandler;
-				do
-				{
-					compareHandler = newHandler;
-					EventHandler<ProgressReportEventArgs> handler2 = (EventHandler<ProgressReportEventArgs>)
-						System.Delegate.Combine(compareHandler, value);
-
-					newHandler = System.Threading.Interlocked.CompareExchange<EventHandler<ProgressReportEventArgs>>(
-						ref this._JobReportedProgress, handler2, compareHandler);
-				} 
-				while (newHandler != compareHandler);
-			}
-			remove
-			{
-				EventHandler<ProgressReportEventArgs> newHandler = this._JobReportedProgress;
-				EventHandler<ProgressReportEventArgs> compareHandler;
-				do
-				{
-					compareHandler = newHandler;
-					EventHandler<ProgressReportEventArgs> handler2 = (EventHandler<ProgressReportEventArgs>)
-						Delegate.Remove(compareHandler, value);
-
-					newHandler = Interlocked.CompareExchange<EventHandler<ProgressReportEventArgs>>(
-						ref this._JobReportedProgress, handler2, compareHandler);
-				}
-				while (newHandler != compareHandler);
-			}
-		}
-
 		public void OnJobReportedProgress(ProgressReportEventArgs e)
 		{
 			// Copied to a local so that a concurrent remove after the null check cannot leave a
 			// null delegate to call.
-			EventHandler<ProgressReportEventArgs> handler = this._JobReportedProgress;
+			EventHandler<ProgressReportEventArgs> handler = this.JobReportedProgress;
 			if (handler != null)
 			{
 				handler(this, e);
