@@ -95,13 +95,13 @@ namespace Belreria.RemoteInstall.Core.Actions
                 //if we are not using logged on credentials, we connect to the "IPC$" share
                 //of the remote computer with the given credentials.
 
-                MapDrive Shredder = new MapDrive();
-                Shredder.UserName = credentials.UserName;
-                Shredder.Password = credentials.Password;
-                Shredder.ShareName = "IPC$";
-                Shredder.ComputerNameOrIP = computer.NameOrIP;
+                MapDrive drive = new MapDrive();
+                drive.UserName = credentials.UserName;
+                drive.Password = credentials.Password;
+                drive.ShareName = "IPC$";
+                drive.ComputerNameOrIP = computer.NameOrIP;
 
-                Boolean x = Shredder.Map();
+                Boolean mapped = drive.Map();
                 // This is set even when Map returns false, so the unmap below runs whenever a map
                 // was attempted.
                 IsDomainLogin = true;
@@ -111,7 +111,7 @@ namespace Belreria.RemoteInstall.Core.Actions
                     Job = job,
                     ReportType = ProgressReport.ProgressReportType.ActionInfo,
                     Action = this,
-                    Message = "Connection to " + computer.NameOrIP + " and share " + Shredder.ShareName + " was " + (x == true ? "successful." : " not successful."),
+                    Message = "Connection to " + computer.NameOrIP + " and share " + drive.ShareName + " was " + (mapped == true ? "successful." : " not successful."),
                     Status = ActionStatusType.InProgress,
                     Value = 0,
                 };
@@ -158,15 +158,15 @@ namespace Belreria.RemoteInstall.Core.Actions
             if (IsDomainLogin)
             {
                 // The unmap uses a fresh MapDrive that is given only the share and the computer.
-                MapDrive Shredder = new MapDrive();
-                Shredder.ShareName = "IPC$";
-                Shredder.ComputerNameOrIP = computer.NameOrIP;
-                Shredder.UnMap();
+                MapDrive drive = new MapDrive();
+                drive.ShareName = "IPC$";
+                drive.ComputerNameOrIP = computer.NameOrIP;
+                drive.UnMap();
                 ProgressReport report = new ProgressReport
                 {
                     Job = job,
                     Action = this,
-                    Message = "Connection to " + computer.NameOrIP + " and share " + Shredder.ShareName + " UnMapped",
+                    Message = "Connection to " + computer.NameOrIP + " and share " + drive.ShareName + " UnMapped",
                     Status = ActionStatusType.InProgress,
                     Value = "",
                     ReportType = ProgressReport.ProgressReportType.ActionInfo
