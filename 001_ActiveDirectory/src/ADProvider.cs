@@ -429,9 +429,8 @@ namespace ActiveDirectory
                     throw new ArgumentOutOfRangeException();
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                ex = ex;
                 throw new ArgumentOutOfRangeException();
             }
 
@@ -454,9 +453,8 @@ namespace ActiveDirectory
                 {
                     OffsetMinutes = Int32.Parse(tempString);
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    ex = ex;
                     throw new ArgumentOutOfRangeException();
                 }
                 // Shifts the value from the offset it was written with to the local offset. With a

@@ -330,7 +330,7 @@ namespace ActiveDirectory
 
             #endregion
 
-            var cr = Task.Factory.StartNew(() =>
+            Task.Factory.StartNew(() =>
             {
                 this.FilterListView(text);
             }, filterToken);
@@ -524,7 +524,7 @@ namespace ActiveDirectory
             // Passing the token means the task never runs if cancellation comes before it is
             // scheduled. Loads share listViewItems, so each one starts only when the one asked for
             // before it has ended, and the container asked for last is the one shown.
-            var cr = this.displayTask = this.displayTask.ContinueWith(t =>
+            this.displayTask = this.displayTask.ContinueWith(t =>
             {
                 this.DisplayContent(adPath);
             }, token, TaskContinuationOptions.LazyCancellation, TaskScheduler.Default);
