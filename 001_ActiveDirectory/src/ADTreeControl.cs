@@ -34,9 +34,9 @@ namespace ActiveDirectory
                 if (_Domains == null)
                 {
                     _Domains = new List<string>();
-                    foreach (System.DirectoryServices.ActiveDirectory.Domain vbDomain in Forest.GetCurrentForest().Domains)
+                    foreach (System.DirectoryServices.ActiveDirectory.Domain domain in Forest.GetCurrentForest().Domains)
                     {
-                        _Domains.Add(vbDomain.Name);
+                        _Domains.Add(domain.Name);
                     }
                 }
                 return _Domains;
@@ -97,36 +97,36 @@ namespace ActiveDirectory
         /// </summary>
         public string SelectedPath {
             get {
-                var savePath = "";
+                var selectedPath = "";
                 if (treeView1.SelectedNode != null)
 
                 {
 
                     ADNode adNode = (ADNode)treeView1.SelectedNode.Tag;
 
-                    savePath = adNode.ADPath;
+                    selectedPath = adNode.ADPath;
 
                 }
 
-                return savePath;}
+                return selectedPath;}
                 
 
         }
 
         public string SelectedName {
             get {
-                string tmpName = "";
+                string selectedName = "";
                 if (treeView1.SelectedNode != null)
 
                 {
 
                     ADNode adNode = (ADNode)treeView1.SelectedNode.Tag;
 
-                    tmpName = adNode.Name;
+                    selectedName = adNode.Name;
 
                 }
 
-                return tmpName;}
+                return selectedName;}
                 
         }
 
@@ -166,8 +166,7 @@ namespace ActiveDirectory
                 // An upper bound above -1 means at least one node matched.
                 if (treeNodes.GetUpperBound(0) > -1)
                 {
-                    var fNode = treeNodes[0];
-                    treeView1.SelectedNode = fNode;
+                    treeView1.SelectedNode = treeNodes[0];
                 }
               
                 return;

@@ -10,8 +10,7 @@ namespace ActiveDirectory
     public partial class OUSelector : Form
     {
         /// <summary>
-        /// The code does not say what the argument means; it is read here as the plainest thing
-        /// it can be: the starting state of the "include sub-containers" check box.
+        /// includeSubItems is the starting state of the "include sub-containers" check box.
         /// </summary>
         public OUSelector(bool includeSubItems)
         {
