@@ -132,10 +132,10 @@ namespace ActiveDirectory
             this.SetupAvailableColumns();
         }
 
-        #region "Proeprties and Events"
+        #region "Properties and Events"
 
         /// <summary>
-        /// Global evetns to cancel actions
+        /// Global events to cancel actions
         /// </summary>
         private CancellationTokenSource tokenSource = null;
         private CancellationToken token;
@@ -167,7 +167,7 @@ namespace ActiveDirectory
         }
 
         /// <summary>
-        /// Default, detault columns
+        /// Default available columns
         /// </summary>
         public static List<ADWindowColumn> GetDefaultAvailableColumns()
         {
