@@ -728,9 +728,9 @@ namespace ActiveDirectory
 
         /// <summary>
         /// Dispatches on the designer Name of the item, so renaming an item in the designer
-        /// silently turns it into a no-op. Names ending in 1 do not always mean the same menu.
-        /// usersToolStripMenuItem1 is Search, while printersToolStripMenuItem1 is Count. Parent
-        /// items such as searchToolStripMenuItem fall through to default.
+        /// silently turns it into a no-op. Items of Show Count start with "count" and items of
+        /// Search for with "search". Parent items such as searchToolStripMenuItem fall through to
+        /// default.
         /// </summary>
         private void MenuItemClicked(string itemName)
         {
@@ -745,43 +745,43 @@ namespace ActiveDirectory
                 case "propertiesToolStripMenuItem":
                     ShowProperties(((ADNode)rightClickNode.Tag).ADPath);
                     break;
-                case "usersToolStripMenuItem":
+                case "countUsersToolStripMenuItem":
                     // Closes the menu before the count runs in the background.
                     menuTreeItems.Close();
                     ShowCount(ADObjectCategory.User, rightClickNode.Text);
                     break;
-                case "groupsToolStripMenuItem":
+                case "countGroupsToolStripMenuItem":
                     menuTreeItems.Close();
                     ShowCount(ADObjectCategory.Group, rightClickNode.Text);
                     break;
-                case "computersToolStripMenuItem":
+                case "countComputersToolStripMenuItem":
                     menuTreeItems.Close();
                     ShowCount(ADObjectCategory.Computer, rightClickNode.Text);
                     break;
-                case "serversToolStripMenuItem":
+                case "countServersToolStripMenuItem":
                     menuTreeItems.Close();
                     ShowCount(ADObjectCategory.Server, rightClickNode.Text);
                     break;
-                case "printersToolStripMenuItem1":
+                case "countPrintersToolStripMenuItem":
                     menuTreeItems.Close();
                     ShowCount(ADObjectCategory.PrintQueue, rightClickNode.Text);
                     break;
-                case "usersToolStripMenuItem1":
+                case "searchUsersToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.User);
                     break;
-                case "computersToolStripMenuItem1":
+                case "searchComputersToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.Computer);
                     break;
-                case "groupsToolStripMenuItem1":
+                case "searchGroupsToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.Group);
                     break;
-                case "organizationalUnitsToolStripMenuItem":
+                case "searchOrganizationalUnitsToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.OrganizationalUnit);
                     break;
-                case "printersToolStripMenuItem":
+                case "searchPrintersToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.PrintQueue);
                     break;
-                case "sitesToolStripMenuItem":
+                case "searchSitesToolStripMenuItem":
                     OnSearchRequested(ADObjectCategory.Site);
                     break;
                 default:

@@ -62,19 +62,19 @@ namespace ActiveDirectory
             this.thisColumnToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.allItemsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.searchToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.usersToolStripMenuItem1 = new System.Windows.Forms.ToolStripMenuItem();
-            this.computersToolStripMenuItem1 = new System.Windows.Forms.ToolStripMenuItem();
-            this.groupsToolStripMenuItem1 = new System.Windows.Forms.ToolStripMenuItem();
-            this.organizationalUnitsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.printersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.sitesToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchUsersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchComputersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchGroupsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchOrganizationalUnitsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchPrintersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.searchSitesToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.toolStripSeparator3 = new System.Windows.Forms.ToolStripSeparator();
             this.countToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.usersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.groupsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.computersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.serversToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
-            this.printersToolStripMenuItem1 = new System.Windows.Forms.ToolStripMenuItem();
+            this.countUsersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.countGroupsToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.countComputersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.countServersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            this.countPrintersToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.propertiesToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             this.panel1.SuspendLayout();
             this.toolStrip1.SuspendLayout();
@@ -407,12 +407,12 @@ namespace ActiveDirectory
             // searchToolStripMenuItem
             // 
             this.searchToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
-            this.usersToolStripMenuItem1,
-            this.computersToolStripMenuItem1,
-            this.groupsToolStripMenuItem1,
-            this.organizationalUnitsToolStripMenuItem,
-            this.printersToolStripMenuItem,
-            this.sitesToolStripMenuItem});
+            this.searchUsersToolStripMenuItem,
+            this.searchComputersToolStripMenuItem,
+            this.searchGroupsToolStripMenuItem,
+            this.searchOrganizationalUnitsToolStripMenuItem,
+            this.searchPrintersToolStripMenuItem,
+            this.searchSitesToolStripMenuItem});
             this.searchToolStripMenuItem.Image = ((System.Drawing.Image)(resources.GetObject("searchToolStripMenuItem.Image")));
             this.searchToolStripMenuItem.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None;
             this.searchToolStripMenuItem.Name = "searchToolStripMenuItem";
@@ -421,41 +421,41 @@ namespace ActiveDirectory
             this.searchToolStripMenuItem.ToolTipText = "Query Active Directory at this location";
             this.searchToolStripMenuItem.DropDownItemClicked += new System.Windows.Forms.ToolStripItemClickedEventHandler(this.searchToolStripMenuItem_DropDownItemClicked);
             // 
-            // usersToolStripMenuItem1
+            // searchUsersToolStripMenuItem
             // 
-            this.usersToolStripMenuItem1.Name = "usersToolStripMenuItem1";
-            this.usersToolStripMenuItem1.Size = new System.Drawing.Size(181, 22);
-            this.usersToolStripMenuItem1.Text = "Users";
+            this.searchUsersToolStripMenuItem.Name = "searchUsersToolStripMenuItem";
+            this.searchUsersToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchUsersToolStripMenuItem.Text = "Users";
             // 
-            // computersToolStripMenuItem1
+            // searchComputersToolStripMenuItem
             // 
-            this.computersToolStripMenuItem1.Name = "computersToolStripMenuItem1";
-            this.computersToolStripMenuItem1.Size = new System.Drawing.Size(181, 22);
-            this.computersToolStripMenuItem1.Text = "Computers";
+            this.searchComputersToolStripMenuItem.Name = "searchComputersToolStripMenuItem";
+            this.searchComputersToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchComputersToolStripMenuItem.Text = "Computers";
             // 
-            // groupsToolStripMenuItem1
+            // searchGroupsToolStripMenuItem
             // 
-            this.groupsToolStripMenuItem1.Name = "groupsToolStripMenuItem1";
-            this.groupsToolStripMenuItem1.Size = new System.Drawing.Size(181, 22);
-            this.groupsToolStripMenuItem1.Text = "Groups";
+            this.searchGroupsToolStripMenuItem.Name = "searchGroupsToolStripMenuItem";
+            this.searchGroupsToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchGroupsToolStripMenuItem.Text = "Groups";
             // 
-            // organizationalUnitsToolStripMenuItem
+            // searchOrganizationalUnitsToolStripMenuItem
             // 
-            this.organizationalUnitsToolStripMenuItem.Name = "organizationalUnitsToolStripMenuItem";
-            this.organizationalUnitsToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
-            this.organizationalUnitsToolStripMenuItem.Text = "Organizational Units";
+            this.searchOrganizationalUnitsToolStripMenuItem.Name = "searchOrganizationalUnitsToolStripMenuItem";
+            this.searchOrganizationalUnitsToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchOrganizationalUnitsToolStripMenuItem.Text = "Organizational Units";
             // 
-            // printersToolStripMenuItem
+            // searchPrintersToolStripMenuItem
             // 
-            this.printersToolStripMenuItem.Name = "printersToolStripMenuItem";
-            this.printersToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
-            this.printersToolStripMenuItem.Text = "Printers";
+            this.searchPrintersToolStripMenuItem.Name = "searchPrintersToolStripMenuItem";
+            this.searchPrintersToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchPrintersToolStripMenuItem.Text = "Printers";
             // 
-            // sitesToolStripMenuItem
+            // searchSitesToolStripMenuItem
             // 
-            this.sitesToolStripMenuItem.Name = "sitesToolStripMenuItem";
-            this.sitesToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
-            this.sitesToolStripMenuItem.Text = "Sites";
+            this.searchSitesToolStripMenuItem.Name = "searchSitesToolStripMenuItem";
+            this.searchSitesToolStripMenuItem.Size = new System.Drawing.Size(181, 22);
+            this.searchSitesToolStripMenuItem.Text = "Sites";
             // 
             // toolStripSeparator3
             // 
@@ -465,46 +465,46 @@ namespace ActiveDirectory
             // countToolStripMenuItem
             // 
             this.countToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
-            this.usersToolStripMenuItem,
-            this.groupsToolStripMenuItem,
-            this.computersToolStripMenuItem,
-            this.serversToolStripMenuItem,
-            this.printersToolStripMenuItem1});
+            this.countUsersToolStripMenuItem,
+            this.countGroupsToolStripMenuItem,
+            this.countComputersToolStripMenuItem,
+            this.countServersToolStripMenuItem,
+            this.countPrintersToolStripMenuItem});
             this.countToolStripMenuItem.Name = "countToolStripMenuItem";
             this.countToolStripMenuItem.Size = new System.Drawing.Size(161, 22);
             this.countToolStripMenuItem.Text = "Show Count";
             this.countToolStripMenuItem.DropDownItemClicked += new System.Windows.Forms.ToolStripItemClickedEventHandler(this.countToolStripMenuItem_DropDownItemClicked);
             // 
-            // usersToolStripMenuItem
+            // countUsersToolStripMenuItem
             // 
-            this.usersToolStripMenuItem.Name = "usersToolStripMenuItem";
-            this.usersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
-            this.usersToolStripMenuItem.Text = "Users";
+            this.countUsersToolStripMenuItem.Name = "countUsersToolStripMenuItem";
+            this.countUsersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
+            this.countUsersToolStripMenuItem.Text = "Users";
             // 
-            // groupsToolStripMenuItem
+            // countGroupsToolStripMenuItem
             // 
-            this.groupsToolStripMenuItem.Name = "groupsToolStripMenuItem";
-            this.groupsToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
-            this.groupsToolStripMenuItem.Text = "Groups";
+            this.countGroupsToolStripMenuItem.Name = "countGroupsToolStripMenuItem";
+            this.countGroupsToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
+            this.countGroupsToolStripMenuItem.Text = "Groups";
             // 
-            // computersToolStripMenuItem
+            // countComputersToolStripMenuItem
             // 
-            this.computersToolStripMenuItem.Name = "computersToolStripMenuItem";
-            this.computersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
-            this.computersToolStripMenuItem.Text = "Computers";
-            this.computersToolStripMenuItem.ToolTipText = "Not including Server class systems.";
+            this.countComputersToolStripMenuItem.Name = "countComputersToolStripMenuItem";
+            this.countComputersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
+            this.countComputersToolStripMenuItem.Text = "Computers";
+            this.countComputersToolStripMenuItem.ToolTipText = "Not including Server class systems.";
             // 
-            // serversToolStripMenuItem
+            // countServersToolStripMenuItem
             // 
-            this.serversToolStripMenuItem.Name = "serversToolStripMenuItem";
-            this.serversToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
-            this.serversToolStripMenuItem.Text = "Servers";
+            this.countServersToolStripMenuItem.Name = "countServersToolStripMenuItem";
+            this.countServersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
+            this.countServersToolStripMenuItem.Text = "Servers";
             // 
-            // printersToolStripMenuItem1
+            // countPrintersToolStripMenuItem
             // 
-            this.printersToolStripMenuItem1.Name = "printersToolStripMenuItem1";
-            this.printersToolStripMenuItem1.Size = new System.Drawing.Size(133, 22);
-            this.printersToolStripMenuItem1.Text = "Printers";
+            this.countPrintersToolStripMenuItem.Name = "countPrintersToolStripMenuItem";
+            this.countPrintersToolStripMenuItem.Size = new System.Drawing.Size(133, 22);
+            this.countPrintersToolStripMenuItem.Text = "Printers";
             // 
             // propertiesToolStripMenuItem
             // 
@@ -566,20 +566,20 @@ namespace ActiveDirectory
         private System.Windows.Forms.ToolStripMenuItem thisRowToolStripMenuItem;
         private System.Windows.Forms.ToolStripMenuItem thisColumnToolStripMenuItem;
         private System.Windows.Forms.ToolStripMenuItem countToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem usersToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem serversToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem computersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem countUsersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem countServersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem countComputersToolStripMenuItem;
         private System.Windows.Forms.ToolStripMenuItem thisCellToolStripMenuItem;
         private System.Windows.Forms.ToolStripStatusLabel lblPerformingAction;
-        private System.Windows.Forms.ToolStripMenuItem groupsToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem countGroupsToolStripMenuItem;
         private System.Windows.Forms.ToolStripMenuItem searchToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem usersToolStripMenuItem1;
-        private System.Windows.Forms.ToolStripMenuItem computersToolStripMenuItem1;
-        private System.Windows.Forms.ToolStripMenuItem groupsToolStripMenuItem1;
-        private System.Windows.Forms.ToolStripMenuItem organizationalUnitsToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem printersToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem sitesToolStripMenuItem;
-        private System.Windows.Forms.ToolStripMenuItem printersToolStripMenuItem1;
+        private System.Windows.Forms.ToolStripMenuItem searchUsersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem searchComputersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem searchGroupsToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem searchOrganizationalUnitsToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem searchPrintersToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem searchSitesToolStripMenuItem;
+        private System.Windows.Forms.ToolStripMenuItem countPrintersToolStripMenuItem;
         private System.Windows.Forms.ToolStripSeparator toolStripSeparator4;
         private System.Windows.Forms.ToolStripButton btnChooseColumns;
     }

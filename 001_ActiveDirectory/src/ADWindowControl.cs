@@ -1105,10 +1105,9 @@ namespace ActiveDirectory
         private void MenuItemClicked(string itemName)
         {
             // Every menu routes here by item Name, so these strings must match the designer names.
-            // The names with a "1" suffix belong to the Search submenu, except
-            // printersToolStripMenuItem1, which is in Show Count; printersToolStripMenuItem is in
-            // Search. Clicking a submenu parent such as "copyToolStripMenuItem1" matches no case
-            // and does nothing.
+            // Items of Show Count start with "count" and items of Search for with "search".
+            // Clicking a submenu parent such as "copyToolStripMenuItem1" matches no case and does
+            // nothing.
             switch (itemName)
             {
                 case "copyToolStripMenuItem":
@@ -1177,7 +1176,7 @@ namespace ActiveDirectory
                         this.ShowProperties((ADObject)this.LastSelectedItem.Tag);
                         break;
                     }
-                case "usersToolStripMenuItem":
+                case "countUsersToolStripMenuItem":
                     {
                         // The context menu is closed first because the count arrives later, from a
                         // background task, in a message box.
@@ -1185,56 +1184,56 @@ namespace ActiveDirectory
                         this.ShowCount(ADObjectCategory.User, this.LastSelectedItem.Text);
                         break;
                     }
-                case "groupsToolStripMenuItem":
+                case "countGroupsToolStripMenuItem":
                     {
                         this.menuWindowItems.Close();
                         this.ShowCount(ADObjectCategory.Group, this.LastSelectedItem.Text);
                         break;
                     }
-                case "computersToolStripMenuItem":
+                case "countComputersToolStripMenuItem":
                     {
                         this.menuWindowItems.Close();
                         this.ShowCount(ADObjectCategory.Computer, this.LastSelectedItem.Text);
                         break;
                     }
-                case "serversToolStripMenuItem":
+                case "countServersToolStripMenuItem":
                     {
                         this.menuWindowItems.Close();
                         this.ShowCount(ADObjectCategory.Server, this.LastSelectedItem.Text);
                         break;
                     }
-                case "printersToolStripMenuItem1":
+                case "countPrintersToolStripMenuItem":
                     {
                         this.menuWindowItems.Close();
                         this.ShowCount(ADObjectCategory.PrintQueue, this.LastSelectedItem.Text);
                         break;
                     }
-                case "usersToolStripMenuItem1":
+                case "searchUsersToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.User);
                         break;
                     }
-                case "computersToolStripMenuItem1":
+                case "searchComputersToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.Computer);
                         break;
                     }
-                case "groupsToolStripMenuItem1":
+                case "searchGroupsToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.Group);
                         break;
                     }
-                case "organizationalUnitsToolStripMenuItem":
+                case "searchOrganizationalUnitsToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.OrganizationalUnit);
                         break;
                     }
-                case "printersToolStripMenuItem":
+                case "searchPrintersToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.PrintQueue);
                         break;
                     }
-                case "sitesToolStripMenuItem":
+                case "searchSitesToolStripMenuItem":
                     {
                         this.OnSearchRequested(ADObjectCategory.Site);
                         break;
